@@ -7,16 +7,6 @@ Partial Public Class mFrmモニター明細
 
 	'** 日時範囲、店番範囲、部門範囲、
 
-	'基本項目クラス
-	Public gPara基本 () As 基本項目
-
-	''' <summary>
-	''' Each entry marks a master table already joined: 1 is the B join, 2 the C join, 3 the D join.
-	''' Every add routine is called only while its flag is False, so conditions on B, C or D appear
-	''' only after their join has been requested.
-	''' </summary>
-	Private mblnTable () As Boolean        'テーブル結合の有無（１．ＢＵＭＯＮ，２．ＢＵＮＲＩ，３．ＳＹＯＨＩ））
-
 	'************************************************************************************************
 	'*  処理概要    ：抽出条件設定処理を行う
 	'*  引数        ：なし

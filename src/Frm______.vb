@@ -91,24 +91,11 @@ Partial Public Class mFrmモニター明細
     ''' company code up to 999.
     ''' </summary>
     Public mintKAISYA_T As Integer = 999
-    ' 2015.01.12 
-    Public Structure 基本項目
-        Dim lngFrom As Long
-        Dim lngTo As Long
-        Public blnWhereFlag As Boolean
-    End Structure
-
     ''' <summary>
     ''' Indexed 0 to 50. blnWhereFlag decides whether lngFrom and lngTo are turned into a WHERE
     ''' condition.
     ''' </summary>
     Public gPara基本(50) As 基本項目
-
-    ' 2015.01.12 
-    Public Structure 取得項目
-        Dim lngFrom As Long
-        Public blnGetFlag As Boolean
-    End Structure
 
     ''' <summary>
     ''' Indexed 0 to 100. blnGetFlag at an index selects the column mapped to that index in the item
@@ -229,7 +216,12 @@ Partial Public Class mFrmモニター明細
     Private mstrSQLT_Where1 As String
     Private mstrSQLT_Order As String
 
-    Private mblnTable(10) As Boolean
+    ''' <summary>
+    ''' Each entry marks a master table already joined: 1 is the B join, 2 the C join, 3 the D join.
+    ''' Every add routine is called only while its flag is False, so conditions on B, C or D appear
+    ''' only after their join has been requested.
+    ''' </summary>
+    Private mblnTable(10) As Boolean        'テーブル結合の有無（１．ＢＵＭＯＮ，２．ＢＵＮＲＩ，３．ＳＹＯＨＩ））
     Private mstrSORT As String
 
     Public Sub New()
