@@ -249,12 +249,12 @@ Partial Public Class mFrmモニター明細
             mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) BETWEEN " & mintKAISYA_F & " AND " & mintKAISYA_T
         End If
 
-        If gblnTRTZM_ERR = False Then
+        If gblnKAKUDOUP_ERR = False Then
             mstrSQLM_Where = mstrSQLM_Where & " AND A.DELDATE = 0 "
         Else
             ' When the flag is set, rows marked with DELDATE 99999999 are returned together with
-            ' live rows (DELDATE 0). The flag tested here is gblnTRTZM_ERR, the same one used for
-            ' TRTZM. DELDATE has no NVL, so rows with a null DELDATE never match either branch.
+            ' live rows (DELDATE 0). The flag tested here is gblnKAKUDOUP_ERR, this table's own.
+            ' DELDATE has no NVL, so rows with a null DELDATE never match either branch.
             mstrSQLM_Where = mstrSQLM_Where & " AND A.DELDATE IN( 0,99999999 ) "
         End If
 

@@ -1,0 +1,33 @@
+' The calling program's part: runs the extraction dialog for a table code and prints the rows
+' that come back. Usage: Example.exe TABLE [totals]
+Module Program
+
+    Sub Main(ByVal args() As String)
+        Dim frm As New mFrmモニター明細
+        frm.subPara_new()
+        frm.gintTABLE = CInt(args(0))
+        frm.gblnGeT明細 = True
+        frm.gblnGet合計 = args.Length > 1 AndAlso args(1) = "totals"
+        frm.gblnFrmDisp = True
+        For i As Integer = 1 To UBound(frm.gPara取得M)
+            frm.gPara取得M(i).blnGetFlag = True
+        Next
+        For i As Integer = 1 To UBound(frm.gPara取得T)
+            frm.gPara取得T(i).blnGetFlag = True
+        Next
+        frm.ShowDialog()
+
+        Console.WriteLine("gblnCancel " & frm.gblnCancel)
+        Print(frm.gdtbOutTableM)
+        Print(frm.gdtbOutTableT)
+    End Sub
+
+    ''' <summary>A header line of the column names, then each row, tab-separated.</summary>
+    Private Sub Print(ByVal table As DataTable)
+        Console.WriteLine(String.Join(vbTab, table.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName)))
+        For Each row As DataRow In table.Rows
+            Console.WriteLine(String.Join(vbTab, row.ItemArray))
+        Next
+    End Sub
+
+End Module

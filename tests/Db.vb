@@ -1,0 +1,47 @@
+Imports MySqlConnector
+
+' What every test shares: rows put into the project's MariaDB database, and the form run as a
+' calling program runs it.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Module Db
+
+    Public ReadOnly SettingsBesideTheHost As String = IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "Setting.xml")
+    Public ReadOnly ConnectionString As String = "Server=localhost;Port=3306;Database=mate;User ID=mate;Password=mate"
+
+    ''' <summary>Empties the table, then inserts one row for each array of values, in the order of columns.</summary>
+    Public Sub Rows(ByVal table As String, ByVal columns As String, ByVal ParamArray values()() As Object)
+        Using cnn As New MySqlConnection(ConnectionString)
+            cnn.Open()
+            Call New MySqlCommand("DELETE FROM " & table, cnn).ExecuteNonQuery()
+            Dim names() As String = columns.Split(","c)
+            Dim marks As String = String.Join(",", names.Select(Function(n, i) "@p" & i))
+            For Each row In values
+                Dim cmd As New MySqlCommand("INSERT INTO " & table & " (" & columns & ") VALUES (" & marks & ")", cnn)
+                For i As Integer = 0 To names.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, row(i))
+                Next
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>Runs the form for a table code: subPara_new, the caller's settings, ShowDialog.</summary>
+    Public Function Run(ByVal table As Integer, ByVal settings As Action(Of mFrmモニター明細)) As mFrmモニター明細
+        ' The form reads its settings beside the calling program, here the test host.
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Setting.xml"), SettingsBesideTheHost, True)
+        Dim frm As New mFrmモニター明細
+        frm.subPara_new()
+        frm.gintTABLE = table
+        frm.gblnGeT明細 = True
+        settings(frm)
+        frm.ShowDialog()
+        Return frm
+    End Function
+
+    ''' <summary>The values of one column, row by row, as text.</summary>
+    Public Function Column(ByVal rows As DataTable, ByVal name As String) As String
+        Return String.Join(",", rows.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(name)).Trim()))
+    End Function
+
+End Module
