@@ -15,6 +15,10 @@ Module Program
         For i As Integer = 1 To UBound(frm.gPara取得T)
             frm.gPara取得T(i).blnGetFlag = True
         Next
+        ' Under Xvfb nobody can answer the message box of a failed start: close it for them.
+        Dim answer As New Timer With {.Interval = 500}
+        AddHandler answer.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot frm).ToList().ForEach(Sub(f) f.Close())
+        answer.Start()
         frm.ShowDialog()
 
         Console.WriteLine("gblnCancel " & frm.gblnCancel)
