@@ -186,7 +186,7 @@ Partial Public Class mFrmモニター明細
         mstrSQLM_Order = " ORDER BY "
 
         '店舗横断フラグが「Z」の場合
-        If gblnInSONOYA Then
+        If gblnInBRILALIO Then
             ' Z系の場合:Z
             ' H系の場合:Y
             subTENPO_Table_ADD_Z()
@@ -235,12 +235,11 @@ Partial Public Class mFrmモニター明細
                     Case 2 ' 作成日
                         mstrSQLM_Item = mstrSQLM_Item & " ,NVL(A.S_DATE    ,0 )  AS  S_DATE "
                     Case 3 ' 店舗コード
-                        If gblnInSONOYA = False Then
+                        If gblnInBRILALIO = False Then
                             mstrSQLM_Item = mstrSQLM_Item & " ,NVL(A.TENPO     ,0 )  AS  TENPO  "
                         Else
                             ' Z.SCD exists only when subTENPO_Table_ADD_Z has added TENPO Z to
-                            ' FROM. With gblnInSONOYA True and no such join, the statement is
-                            ' invalid.
+                            ' FROM, which subMake_SQL_SITZM does under the same flag.
                             mstrSQLM_Item = mstrSQLM_Item & " ,NVL(Z.SCD       ,0 )  AS  TENPO  "
                         End If
                     Case 4 ' 処理区分

@@ -363,12 +363,12 @@ Partial Public Class mFrmモニター明細
 							
 							
 							If .lngFrom = .lngTo Then 
-								mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.DENPR , 0) = " & CStr( .lngFrom)
+								mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENPR , 0) = " & CStr( .lngFrom)
 							Else
 								
 								If .lngFrom = 0 And .lngTo >= 9 Then 
 								Else
-									mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.DENPR  , 0 ) BETWEEN " & CStr( .lngFrom) & " AND " & CStr( .lngTo)
+									mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENPR  , 0 ) BETWEEN " & CStr( .lngFrom) & " AND " & CStr( .lngTo)
 								End If
 							End If
 						Case 30

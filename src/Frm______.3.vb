@@ -315,7 +315,7 @@ Partial Public Class mFrmモニター明細
                         Case 3      ' 店舗
                             If mblnTenpoFree = True Then
                                 '   店舗自由指定の場合(=無指定を含む)
-                                mstrSQLM_Where = mstrSQLM_Where & "  AND  A.TENPO  " & mstrWhereInTenpo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO  " & mstrWhereInTenpo
                             Else
                                 If .lngFrom = .lngTo Then
                                     mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO = " & CStr(.lngFrom)
@@ -440,10 +440,10 @@ Partial Public Class mFrmモニター明細
                             '文字列型の項目の時は、文字(全てが数字の場合も数字)
                             'Ｖｆはないが従業員コードと同じように文字にしたほうが良い
                             If .lngFrom = .lngTo Then           '指定が ": Vfよりは１桁多い
-                                mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.DATA13 , 0) = " & CStr(.lngFrom)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DATA13 , 0) = " & CStr(.lngFrom)
                             Else
                                 If .lngFrom <> 0 Or .lngTo < 9 Then
-                                    mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.DATA13 , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
+                                    mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DATA13 , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
                                 End If
                             End If
                     End Select

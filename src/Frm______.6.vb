@@ -217,10 +217,9 @@ Partial Public Class mFrmモニター明細
                     Case 65
                         mstrSQLM_Item = mstrSQLM_Item & " ,COALESCE(A.TAXRATE_D, 0) AS TAXRATE_D "
                     Case 66
-                        ' This is the only column read from alias B. The FROM clause built
-                        ' elsewhere must join a table aliased B, or the query fails whenever index
-                        ' 66 is ticked.
-                        mstrSQLM_Item = mstrSQLM_Item & " ,COALESCE(B.HCODE, '') AS HCODE "
+                        ' This is the only column read from SYOHN_H, alias H, which
+                        ' subMake_SQL_HACYU and subMake_SQL_HACYU_SK join.
+                        mstrSQLM_Item = mstrSQLM_Item & " ,COALESCE(H.HCODE, '') AS HCODE "
                 End Select
             End If
         Next i

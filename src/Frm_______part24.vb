@@ -639,12 +639,12 @@ Partial Public Class mFrmモニター明細
                         Case 29
                             If .lngFrom = .lngTo Then
                                 '***  開始と終了が同じ
-                                mstrSQLM_Where += "  AND  NVL(A.DATA13 , 0) = " & .lngFrom
+                                mstrSQLT_Where += "  AND  NVL(A.DATA13 , 0) = " & .lngFrom
                             Else
                                 If .lngFrom = 0 And .lngTo >= 9 Then
                                 Else
                                     '***  防止対策 ADD 2012/11/29
-                                    mstrSQLM_Where += "  AND  NVL(A.DATA13 , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
+                                    mstrSQLT_Where += "  AND  NVL(A.DATA13 , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
                                 End If
                             End If
 
