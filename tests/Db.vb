@@ -44,4 +44,9 @@ Public Module Db
         Return String.Join(",", rows.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(name)).Trim()))
     End Function
 
+    ''' <summary>The column names, in order.</summary>
+    Public Function Names(ByVal rows As DataTable) As String
+        Return String.Join(",", rows.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
+    End Function
+
 End Module

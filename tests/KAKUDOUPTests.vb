@@ -27,7 +27,7 @@ Public Class KAKUDOUPTests
     <Fact>
     Public Sub ReadsTheLiveSlipsOfTheCompanyInTheDateRangeSortedByStore()
         Dim found As DataTable = Slips(False)
-        Assert.Equal("KAISYA,S_DATE,TENPO,HINBAN", String.Join(",", found.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName)))
+        Assert.Equal("KAISYA,S_DATE,TENPO,HINBAN", Names(found))
         Assert.Equal("A,B,C", Column(found, "HINBAN"))
     End Sub
 

@@ -1,0 +1,95 @@
+' Job 34: sales. URTZM detail, JUTZT joined to URTZM, URTZT totals.
+Public Class SalesTests
+
+    Public Sub New()
+        Rows("URTZM", "KAISYA,S_DATE,TENPO,REGNO,KUBN,MKUBN,DELDATE,DENP,GYO,BGYO,BUMON",
+             {1, 20260110, 3, 1, 1, 0, 0, 1, 1, 0, 10},
+             {1, 20260110, 5, 1, 1, 0, 0, 2, 1, 0, 10},
+             {1, 20260110, 3, 1, 1, 0, 0, 3, 1, 0, 20},
+             {1, 20260110, 7, 1, 1, 0, 0, 4, 1, 0, 10})
+        Rows("BUMON", "KAISYA,CD,GRUP", {1, 10, 100}, {1, 20, 200})
+        Rows("BUNRI", "KAISYA,CD,GRUP", {1, 100, 9}, {1, 200, 8})
+        Rows("TENPO", "KAISYA,CD,SCD", {1, 3, 903}, {1, 5, 905})
+    End Sub
+
+    ''' <summary>Stores 3 and 5 (free list, or 903 to 905 through TENPO Z), group 9 of BUNRI.</summary>
+    Private Function Sales(ByVal throughTenpo As Boolean) As DataTable
+        Return Run(34, Sub(frm)
+                           frm.gblnInBRILALIO = throughTenpo
+                           frm.gPara基本(3).blnWhereFlag = True
+                           frm.gPara基本(3).lngFrom = 903
+                           frm.gPara基本(3).lngTo = 905
+                           frm.mblnTenpoFree = Not throughTenpo
+                           frm.mudtTENPO_SET = {3, 5}
+                           frm.mintTENPO_Free_MAX = 2
+                           frm.gPara基本(4).blnWhereFlag = True
+                           frm.gPara基本(4).lngFrom = 9
+                           frm.gPara基本(4).lngTo = 9
+                           frm.gPara取得M(3).blnGetFlag = True
+                           frm.gPara取得M(10).blnGetFlag = True
+                       End Sub).gdtbOutTableM
+    End Function
+
+    <Fact>
+    Public Sub TheDetailKeepsTheFreeStoresOfTheGroup()
+        Dim found As DataTable = Sales(False)
+        Assert.Equal("1,2", Column(found, "DENP"))
+        Assert.Equal("3,5", Column(found, "TENPO"))
+    End Sub
+
+    <Fact>
+    Public Sub UnderInBRILALIOTheStoreIsTheOneTENPOMapsItTo()
+        Dim found As DataTable = Sales(True)
+        Assert.Equal("1,2", Column(found, "DENP"))
+        Assert.Equal("903,905", Column(found, "TENPO"))
+    End Sub
+
+    <Fact>
+    Public Sub TheJournalVariantKeepsJournalLinesWithoutASale()
+        Rows("JUTZT", "KAISYA,S_DATE,TENPO,REGNO,KUBN,SEQ,GYO,BGYO,DENP",
+             {1, 20260110, 3, 1, 11, 1, 1, 0, 501},
+             {1, 20260110, 3, 1, 12, 99, 1, 0, 502},
+             {1, 20260110, 3, 1, 13, 3, 1, 0, 503})
+        Dim found As DataTable = Run(34, Sub(frm)
+                                             frm.gblnUseJUTZT = True
+                                             frm.gPara取得M(5).blnGetFlag = True
+                                             frm.gPara取得M(10).blnGetFlag = True
+                                             frm.gPara取得M(16).blnGetFlag = True
+                                         End Sub).gdtbOutTableM
+        Assert.Equal("501,502", Column(found, "DENP"))
+        Assert.Equal("1,2", Column(found, "KUBN"))
+        Assert.Equal("10,0", Column(found, "BUMON"))
+    End Sub
+
+    Private Function Totals(ByVal withGYO As Boolean) As DataTable
+        Rows("URTZT", "KAISYA,S_DATE,TENPO,REGNO,KUBN,KYAKU,DDATE,DENP,GYO,DKUBN,DELDATE,DATA13",
+             {1, 20260111, 3, 1, 1, 0, 0, 10, 1, 0, 0, 1},
+             {1, 20260110, 3, 1, 1, 0, 0, 20, 1, 0, 0, 1},
+             {1, 20260110, 3, 1, 1, 0, 0, 20, 2, 0, 0, 1},
+             {1, 20260109, 3, 1, 1, 0, 0, 30, 1, 0, 0, 2})
+        Return Run(34, Sub(frm)
+                           frm.gblnGeT明細 = False
+                           frm.gblnGet合計 = True
+                           frm.gPara取得T(10).blnGetFlag = withGYO
+                           frm.gPara基本(29).blnWhereFlag = True
+                           frm.gPara基本(29).lngFrom = 1
+                           frm.gPara基本(29).lngTo = 1
+                       End Sub).gdtbOutTableT
+    End Function
+
+    <Fact>
+    Public Sub TotalsWithoutGYOHaveOneRowASlipInKeyOrder()
+        Dim found As DataTable = Totals(False)
+        Assert.Equal("KAISYA,S_DATE,TENPO,REGNO,KUBN,KYAKU,DDATE,DENP,DKUBN", Names(found))
+        Assert.Equal("20,10", Column(found, "DENP"))
+    End Sub
+
+    <Fact>
+    Public Sub TotalsWithGYOHaveOneRowALine()
+        Dim found As DataTable = Totals(True)
+        Assert.Equal("KAISYA,S_DATE,TENPO,REGNO,KUBN,KYAKU,DDATE,DENP,GYO,DKUBN", Names(found))
+        Assert.Equal("20,20,10", Column(found, "DENP"))
+        Assert.Equal("1,2,1", Column(found, "GYO"))
+    End Sub
+
+End Class
