@@ -1,0 +1,86 @@
+' Job 36: individual purchases. SITZM detail, SITZT totals.
+Public Class PurchaseTests
+
+    Public Sub New()
+        Rows("SITZM", "KAISYA,S_DATE,TENPO,MKUBN,DELDATE,DENP,GYO,BUMON,JAN",
+             {1, 20260110, 3, 0, 0, 1, 1, 10, 111},
+             {1, 20260110, 5, 2, 0, 2, 1, 10, 111},
+             {1, 20260110, 3, 1, 0, 3, 1, 10, 111},
+             {1, 20260301, 3, 0, 0, 4, 1, 10, 111},
+             {1, 20260110, 9, 0, 0, 5, 1, 10, 111},
+             {1, 20260110, 3, 0, 0, 6, 1, 20, 111},
+             {1, 20260110, 3, 0, 0, 7, 1, 10, 222})
+        Rows("BUMON", "KAISYA,CD,GRUP", {1, 10, 100}, {1, 20, 200})
+        Rows("BUNRI", "KAISYA,CD,GRUP", {1, 100, 9}, {1, 200, 8})
+        Rows("SYOHN", "KAISYA,TENPO,CD,CLASS", {1, 3, 111, 1}, {1, 5, 111, 1}, {1, 3, 222, 2})
+        Rows("TENPO", "KAISYA,CD,SCD", {1, 3, 903}, {1, 5, 905})
+        Rows("SITZT", "KAISYA,S_DATE,TENPO,KUBN,SIIRE,SEQ,DDATE,DENP,GYO,DENPR,DELDATE",
+             {1, 20260111, 3, 1, 7, 0, 0, 10, 1, 1, 0},
+             {1, 20260110, 3, 1, 7, 0, 0, 20, 1, 1, 0},
+             {1, 20260110, 3, 1, 7, 0, 0, 20, 2, 1, 0},
+             {1, 20260109, 3, 1, 7, 0, 0, 30, 1, 2, 0})
+    End Sub
+
+    <Fact>
+    Public Sub TheDetailKeepsTheRowsOfEveryFilterAndTheBaraTypesMKUBN()
+        Dim found As DataTable = Run(36, Sub(frm)
+                                             frm.gintBaraType = 2
+                                             For Each item In {1, 3, 4, 9}
+                                                 frm.gPara基本(item).blnWhereFlag = True
+                                             Next
+                                             frm.gPara基本(1).lngFrom = 20260101
+                                             frm.gPara基本(1).lngTo = 20260131
+                                             frm.gPara基本(3).lngFrom = 1
+                                             frm.gPara基本(3).lngTo = 5
+                                             frm.gPara基本(4).lngFrom = 9
+                                             frm.gPara基本(4).lngTo = 9
+                                             frm.gPara基本(9).lngFrom = 1
+                                             frm.gPara基本(9).lngTo = 1
+                                             frm.gPara取得M(9).blnGetFlag = True
+                                         End Sub).gdtbOutTableM
+        Assert.Equal("1,2", Column(found, "DENP"))
+    End Sub
+
+    <Fact>
+    Public Sub UnderInBRILALIOBothQueriesReadTheStoreThatTENPOMapsItTo()
+        Dim frm As mFrmモニター明細 = Run(36, Sub(f)
+                                              f.gblnInBRILALIO = True
+                                              f.gblnGet合計 = True
+                                              f.gPara基本(3).blnWhereFlag = True
+                                              f.gPara基本(3).lngFrom = 903
+                                              f.gPara基本(3).lngTo = 904
+                                              f.gPara取得M(3).blnGetFlag = True
+                                              f.gPara取得M(9).blnGetFlag = True
+                                          End Sub)
+        Assert.Equal("1,3,4,6,7", Column(frm.gdtbOutTableM, "DENP"))
+        Assert.Equal("903,903,903,903,903", Column(frm.gdtbOutTableM, "TENPO"))
+        Assert.Equal("903,903,903", Column(frm.gdtbOutTableT, "TENPO"))
+    End Sub
+
+    Private Function Totals(ByVal withGYO As Boolean) As DataTable
+        Return Run(36, Sub(frm)
+                           frm.gblnGeT明細 = False
+                           frm.gblnGet合計 = True
+                           frm.gPara取得T(9).blnGetFlag = withGYO
+                           frm.gPara基本(29).blnWhereFlag = True
+                           frm.gPara基本(29).lngFrom = 1
+                           frm.gPara基本(29).lngTo = 1
+                       End Sub).gdtbOutTableT
+    End Function
+
+    <Fact>
+    Public Sub TotalsWithoutGYOHaveOneRowASlipInKeyOrder()
+        Dim found As DataTable = Totals(False)
+        Assert.Equal("KAISYA,S_DATE,TENPO,KUBN,SIIRE,SEQ,DDATE,DENP", Names(found))
+        Assert.Equal("20,10", Column(found, "DENP"))
+    End Sub
+
+    <Fact>
+    Public Sub TotalsWithGYOHaveOneRowALine()
+        Dim found As DataTable = Totals(True)
+        Assert.Equal("KAISYA,S_DATE,TENPO,KUBN,SIIRE,SEQ,DDATE,DENP,GYO", Names(found))
+        Assert.Equal("20,20,10", Column(found, "DENP"))
+        Assert.Equal("1,2,1", Column(found, "GYO"))
+    End Sub
+
+End Class
