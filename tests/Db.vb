@@ -41,7 +41,7 @@ Public Module Db
 
     ''' <summary>The values of one column, row by row, as text.</summary>
     Public Function Column(ByVal rows As DataTable, ByVal name As String) As String
-        Return String.Join(",", rows.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(name)).Trim()))
+        Return String.Join(",", rows.Rows.Cast(Of DataRow).Select(Function(r) r(name).ToString().Trim()))
     End Function
 
     ''' <summary>The column names, in order.</summary>
