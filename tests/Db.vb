@@ -6,7 +6,7 @@ Imports MySqlConnector
 
 Public Module Db
 
-    Public ReadOnly SettingsBesideTheHost As String = IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "Setting.xml")
+    Public ReadOnly SettingsBesideTheHost As String = IO.Path.Combine(Application.StartupPath, "Setting.xml")
     Public ReadOnly ConnectionString As String = "Server=localhost;Port=3306;Database=mate;User ID=mate;Password=mate"
 
     ''' <summary>Empties the table, then inserts one row for each array of values, in the order of columns.</summary>
@@ -26,16 +26,41 @@ Public Module Db
         End Using
     End Sub
 
-    ''' <summary>Runs the form for a table code: subPara_new, the caller's settings, ShowDialog.</summary>
-    Public Function Run(ByVal table As Integer, ByVal settings As Action(Of mFrmモニター明細)) As mFrmモニター明細
-        ' The form reads its settings beside the calling program, here the test host.
-        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Setting.xml"), SettingsBesideTheHost, True)
+    ''' <summary>The settings file that ships beside the library.</summary>
+    Public ReadOnly Shipped As String = IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Setting.xml"))
+
+    ''' <summary>How many message boxes the last run showed (and the test closed).</summary>
+    Public MessagesShown As Integer
+
+    ''' <summary>
+    ''' Runs the form for a table code: subPara_new, the caller's settings, ShowDialog. The form
+    ''' reads its settings file beside the calling program, here the test host: the shipped one,
+    ''' the text given, or none when the text is empty.
+    ''' </summary>
+    Public Function Run(ByVal table As Integer, ByVal settings As Action(Of mFrmモニター明細), Optional ByVal settingText As String = Nothing) As mFrmモニター明細
+        If settingText Is Nothing Then settingText = Shipped
+        If settingText = "" Then
+            IO.File.Delete(SettingsBesideTheHost)
+        Else
+            IO.File.WriteAllText(SettingsBesideTheHost, settingText)
+        End If
         Dim frm As New mFrmモニター明細
         frm.subPara_new()
         frm.gintTABLE = table
         frm.gblnGeT明細 = True
         settings(frm)
+        ' Nobody can answer a message box under Xvfb: the test closes it, and counts it.
+        MessagesShown = 0
+        Dim answer As New Timer With {.Interval = 200}
+        AddHandler answer.Tick, Sub()
+                                    For Each box In Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot frm).ToList()
+                                        MessagesShown += 1
+                                        box.Close()
+                                    Next
+                                End Sub
+        answer.Start()
         frm.ShowDialog()
+        answer.Dispose()
         Return frm
     End Function
 

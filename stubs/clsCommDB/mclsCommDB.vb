@@ -53,7 +53,8 @@ Public Class mclsCommDB
             If blnLog Then
                 Dim folder As String = Path.Combine(mstrPATH, Xml初期設定.XmlLOG_PATH)
                 Directory.CreateDirectory(folder)
-                mLog = New StreamWriter(Path.Combine(folder, Xml初期設定.XmlLOG), True)
+                ' Shared, so that a run which ends without psb共通終了 does not lock out the next.
+                mLog = New StreamWriter(New FileStream(Path.Combine(folder, Xml初期設定.XmlLOG), FileMode.Append, FileAccess.Write, FileShare.ReadWrite))
             End If
             Return True
         Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is InvalidOperationException
