@@ -53,6 +53,19 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub TheCancelButtonShowsItsMessageLogsAndCancels()
+        Dim frm As mFrmモニター明細 = Run(84, Sub(f)
+                                              ' The click waits in the queue behind Shown, as a user's does while the
+                                              ' form reads; the form is shown, so that its button takes a click.
+                                              f.gblnFrmDisp = True
+                                              AddHandler f.Load, Sub() f.BeginInvoke(Sub() f.BeginInvoke(Sub() f.Controls.OfType(Of Button).Single().PerformClick()))
+                                          End Sub)
+        Assert.Equal(1, MessagesShown)
+        Assert.True(frm.gblnCancel)
+        Assert.EndsWith("ユーザーキャンセルされました。", LastLogLine())
+    End Sub
+
+    <Fact>
     Public Sub AFailedQueryIsLoggedCancelsAndReturnsNoRows()
         Dim rename = Sub(sql As String)
                          Using cnn As New MySqlConnection(ConnectionString)
@@ -65,15 +78,18 @@ Public Class StartTests
             Dim frm As mFrmモニター明細 = Run(84, AddressOf Slips)
             Assert.True(frm.gblnCancel)
             Assert.Equal(0, frm.gdtbOutTableM.Rows.Count)
-            Dim logged As String
-            Using log As New IO.StreamReader(New IO.FileStream(IO.Path.Combine(Application.StartupPath, "log", "Frm.log"), IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
-                logged = log.ReadToEnd().TrimEnd().Split(ControlChars.Lf).Last()
-            End Using
+            Dim logged As String = LastLogLine()
             Assert.Contains("ERR,Frmモニター明細_NE", logged)
             Assert.Contains("FROM  KAKUDOUP A", logged)
         Finally
             rename("RENAME TABLE KAKUDOUP_AWAY TO KAKUDOUP")
         End Try
     End Sub
+
+    Private Shared Function LastLogLine() As String
+        Using log As New IO.StreamReader(New IO.FileStream(IO.Path.Combine(Application.StartupPath, "log", "Frm.log"), IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
+            Return log.ReadToEnd().TrimEnd().Split(ControlChars.Lf).Last()
+        End Using
+    End Function
 
 End Class
