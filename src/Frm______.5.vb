@@ -395,14 +395,7 @@ Partial Public Class mFrmモニター明細
         mstrSQLM_Item = ""
         mstrSQLM_From = " FROM  HACYU A "
 
-        ' The LEFT JOIN keeps order rows that have no SYOHN_H match. Their H columns are then
-        ' null. H, not B: the group filters join BUMON as B.
-        mstrSQLM_From = mstrSQLM_From & "  LEFT JOIN SYOHN_H H "
-        mstrSQLM_From = mstrSQLM_From & "    ON ( "
-        mstrSQLM_From = mstrSQLM_From & "      H.KAISYA = A.KAISYA "
-        mstrSQLM_From = mstrSQLM_From & "      AND H.TENPO = A.TENPO "
-        mstrSQLM_From = mstrSQLM_From & "      AND H.CD = A.JAN "
-        mstrSQLM_From = mstrSQLM_From & "    ) "
+        Call subSYOHN_H_Add()
 
         ' The tag and product columns are wrapped in NVL, so rows with no match show 0 or a blank
         ' instead of null.

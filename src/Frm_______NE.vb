@@ -591,6 +591,18 @@ Partial Public Class mFrmモニター明細
         mblnTable(2) = True
     End Sub
 
+    '-----------------------------------------------------
+    Private Sub subSYOHN_H_Add()
+        ' The LEFT JOIN keeps order rows that have no SYOHN_H match. Their H columns are then
+        ' null. H, not B: the group filters join BUMON as B.
+        mstrSQLM_From = mstrSQLM_From & "  LEFT JOIN SYOHN_H H "
+        mstrSQLM_From = mstrSQLM_From & "    ON ( "
+        mstrSQLM_From = mstrSQLM_From & "      H.KAISYA = A.KAISYA "
+        mstrSQLM_From = mstrSQLM_From & "      AND H.TENPO = A.TENPO "
+        mstrSQLM_From = mstrSQLM_From & "      AND H.CD = A.JAN "
+        mstrSQLM_From = mstrSQLM_From & "    ) "
+    End Sub
+
 
 #End Region
 

@@ -13,12 +13,7 @@ Partial Public Class mFrmモニター明細
         mstrSQLM_Head = " SELECT NVL(A.KAISYA,0) AS KAISYA "
         mstrSQLM_Item = ""
         mstrSQLM_From = " FROM  HACYU A "
-        mstrSQLM_From = mstrSQLM_From & "  LEFT JOIN SYOHN_H H "
-        mstrSQLM_From = mstrSQLM_From & "    ON ( "
-        mstrSQLM_From = mstrSQLM_From & "      H.KAISYA = A.KAISYA "
-        mstrSQLM_From = mstrSQLM_From & "      AND H.TENPO = A.TENPO "
-        mstrSQLM_From = mstrSQLM_From & "      AND H.CD = A.JAN "
-        mstrSQLM_From = mstrSQLM_From & "    ) "
+        Call subSYOHN_H_Add()
         '条件部の作成（共通default）
         If mblnKAISYA_FT = False Then
             '１社のみ
