@@ -64,6 +64,22 @@ Public Module Db
         Return frm
     End Function
 
+    ''' <summary>Turns on the filter of an item, from lngFrom to lngTo.</summary>
+    <Runtime.CompilerServices.Extension>
+    Public Sub Filter(ByVal frm As mFrmモニター明細, ByVal item As Integer, ByVal lngFrom As Long, ByVal lngTo As Long)
+        frm.gPara基本(item).blnWhereFlag = True
+        frm.gPara基本(item).lngFrom = lngFrom
+        frm.gPara基本(item).lngTo = lngTo
+    End Sub
+
+    ''' <summary>Turns on the text filter of an item, from strFrom to strTo.</summary>
+    <Runtime.CompilerServices.Extension>
+    Public Sub Filter(ByVal frm As mFrmモニター明細, ByVal item As Integer, ByVal strFrom As String, ByVal strTo As String)
+        frm.gPara基本(item).blnWhereFlag = True
+        frm.gPara基本(item).strFrom = strFrom
+        frm.gPara基本(item).strTo = strTo
+    End Sub
+
     ''' <summary>The values of one column, row by row, as text.</summary>
     Public Function Column(ByVal rows As DataTable, ByVal name As String) As String
         Return String.Join(",", rows.Rows.Cast(Of DataRow).Select(Function(r) r(name).ToString().Trim()))

@@ -16,15 +16,9 @@ Public Class JYTZMTests
     <Fact>
     Public Sub TheDetailKeepsTheFiltersAndSortsByStoreThenDate()
         Dim found As DataTable = Run(87, Sub(frm)
-                                             For Each item In {1, 4, 31}
-                                                 frm.gPara基本(item).blnWhereFlag = True
-                                             Next
-                                             frm.gPara基本(1).lngFrom = 20260101
-                                             frm.gPara基本(1).lngTo = 20260131
-                                             frm.gPara基本(4).lngFrom = 9
-                                             frm.gPara基本(4).lngTo = 9
-                                             frm.gPara基本(31).strFrom = "B"
-                                             frm.gPara基本(31).strTo = "B"
+                                             frm.Filter(1, 20260101, 20260131)
+                                             frm.Filter(4, 9, 9)
+                                             frm.Filter(31, "B", "B")
                                              frm.gPara基本(3).intOrderBy = 1
                                              frm.gPara基本(1).intOrderBy = 2
                                              frm.gPara取得M(10).blnGetFlag = True

@@ -14,9 +14,7 @@ Public Class KAKUDOUPTests
     Private Function Slips(ByVal errorRows As Boolean) As DataTable
         Return Run(84, Sub(frm)
                            frm.gblnKAKUDOUP_ERR = errorRows
-                           frm.gPara基本(1).blnWhereFlag = True
-                           frm.gPara基本(1).lngFrom = 20260101
-                           frm.gPara基本(1).lngTo = 20260131
+                           frm.Filter(1, 20260101, 20260131)
                            frm.gPara基本(3).intOrderBy = 1
                            frm.gPara取得M(2).blnGetFlag = True
                            frm.gPara取得M(4).blnGetFlag = True

@@ -7,12 +7,8 @@ Public Class OrderTests
              {1, 20260110, 5, 1}, {1, 20260110, 3, 2}, {1, 20260111, 3, 3},
              {1, 20260301, 3, 4}, {1, 20260110, 9, 5}, {2, 20260110, 3, 6})
         Dim found As DataTable = Run(32, Sub(frm)
-                                             frm.gPara基本(1).blnWhereFlag = True
-                                             frm.gPara基本(1).lngFrom = 20260101
-                                             frm.gPara基本(1).lngTo = 20260131
-                                             frm.gPara基本(3).blnWhereFlag = True
-                                             frm.gPara基本(3).lngFrom = 1
-                                             frm.gPara基本(3).lngTo = 5
+                                             frm.Filter(1, 20260101, 20260131)
+                                             frm.Filter(3, 1, 5)
                                              frm.gPara基本(3).intOrderBy = 1
                                              frm.gPara取得M(3).blnGetFlag = True
                                          End Sub).gdtbOutTableM
@@ -34,9 +30,7 @@ Public Class OrderTests
     Public Sub OrderEntryFiltersByGroupAndReadsTheHCODEOfSYOHN_H()
         Orders()
         Dim found As DataTable = Run(33, Sub(frm)
-                                             frm.gPara基本(4).blnWhereFlag = True
-                                             frm.gPara基本(4).lngFrom = 9
-                                             frm.gPara基本(4).lngTo = 9
+                                             frm.Filter(4, 9, 9)
                                              frm.gPara取得M(6).blnGetFlag = True
                                              frm.gPara取得M(66).blnGetFlag = True
                                          End Sub).gdtbOutTableM

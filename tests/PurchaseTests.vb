@@ -25,17 +25,10 @@ Public Class PurchaseTests
     Public Sub TheDetailKeepsTheRowsOfEveryFilterAndTheBaraTypesMKUBN()
         Dim found As DataTable = Run(36, Sub(frm)
                                              frm.gintBaraType = 2
-                                             For Each item In {1, 3, 4, 9}
-                                                 frm.gPara基本(item).blnWhereFlag = True
-                                             Next
-                                             frm.gPara基本(1).lngFrom = 20260101
-                                             frm.gPara基本(1).lngTo = 20260131
-                                             frm.gPara基本(3).lngFrom = 1
-                                             frm.gPara基本(3).lngTo = 5
-                                             frm.gPara基本(4).lngFrom = 9
-                                             frm.gPara基本(4).lngTo = 9
-                                             frm.gPara基本(9).lngFrom = 1
-                                             frm.gPara基本(9).lngTo = 1
+                                             frm.Filter(1, 20260101, 20260131)
+                                             frm.Filter(3, 1, 5)
+                                             frm.Filter(4, 9, 9)
+                                             frm.Filter(9, 1, 1)
                                              frm.gPara取得M(9).blnGetFlag = True
                                          End Sub).gdtbOutTableM
         Assert.Equal("1,2", Column(found, "DENP"))
@@ -46,9 +39,7 @@ Public Class PurchaseTests
         Dim frm As mFrmモニター明細 = Run(36, Sub(f)
                                               f.gblnInBRILALIO = True
                                               f.gblnGet合計 = True
-                                              f.gPara基本(3).blnWhereFlag = True
-                                              f.gPara基本(3).lngFrom = 903
-                                              f.gPara基本(3).lngTo = 904
+                                              f.Filter(3, 903, 904)
                                               f.gPara取得M(3).blnGetFlag = True
                                               f.gPara取得M(9).blnGetFlag = True
                                           End Sub)
@@ -62,9 +53,7 @@ Public Class PurchaseTests
                            frm.gblnGeT明細 = False
                            frm.gblnGet合計 = True
                            frm.gPara取得T(9).blnGetFlag = withGYO
-                           frm.gPara基本(29).blnWhereFlag = True
-                           frm.gPara基本(29).lngFrom = 1
-                           frm.gPara基本(29).lngTo = 1
+                           frm.Filter(29, 1, 1)
                        End Sub).gdtbOutTableT
     End Function
 

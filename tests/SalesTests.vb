@@ -16,15 +16,11 @@ Public Class SalesTests
     Private Function Sales(ByVal throughTenpo As Boolean) As DataTable
         Return Run(34, Sub(frm)
                            frm.gblnInBRILALIO = throughTenpo
-                           frm.gPara基本(3).blnWhereFlag = True
-                           frm.gPara基本(3).lngFrom = 903
-                           frm.gPara基本(3).lngTo = 905
+                           frm.Filter(3, 903, 905)
                            frm.mblnTenpoFree = Not throughTenpo
                            frm.mudtTENPO_SET = {3, 5}
                            frm.mintTENPO_Free_MAX = 2
-                           frm.gPara基本(4).blnWhereFlag = True
-                           frm.gPara基本(4).lngFrom = 9
-                           frm.gPara基本(4).lngTo = 9
+                           frm.Filter(4, 9, 9)
                            frm.gPara取得M(3).blnGetFlag = True
                            frm.gPara取得M(10).blnGetFlag = True
                        End Sub).gdtbOutTableM
@@ -71,9 +67,7 @@ Public Class SalesTests
                            frm.gblnGeT明細 = False
                            frm.gblnGet合計 = True
                            frm.gPara取得T(10).blnGetFlag = withGYO
-                           frm.gPara基本(29).blnWhereFlag = True
-                           frm.gPara基本(29).lngFrom = 1
-                           frm.gPara基本(29).lngTo = 1
+                           frm.Filter(29, 1, 1)
                        End Sub).gdtbOutTableT
     End Function
 

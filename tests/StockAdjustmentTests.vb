@@ -12,17 +12,10 @@ Public Class StockAdjustmentTests
              {1, 20260110, 100000, 3, 0, 99999999, 6, 1, 0, "B", "RED"})
         Dim found As DataTable = Run(71, Sub(frm)
                                              frm.gblnTRTZM_ERR = True
-                                             For Each item In {1, 2, 31, 35}
-                                                 frm.gPara基本(item).blnWhereFlag = True
-                                             Next
-                                             frm.gPara基本(1).lngFrom = 20260110
-                                             frm.gPara基本(1).lngTo = 20260111
-                                             frm.gPara基本(2).lngFrom = 90000
-                                             frm.gPara基本(2).lngTo = 170000
-                                             frm.gPara基本(31).strFrom = "A"
-                                             frm.gPara基本(31).strTo = "C"
-                                             frm.gPara基本(35).strFrom = "RED"
-                                             frm.gPara基本(35).strTo = "RED"
+                                             frm.Filter(1, 20260110, 20260111)
+                                             frm.Filter(2, 90000, 170000)
+                                             frm.Filter(31, "A", "C")
+                                             frm.Filter(35, "RED", "RED")
                                              frm.gPara取得M(10).blnGetFlag = True
                                          End Sub).gdtbOutTableM
         Assert.Equal("1,3,6", Column(found, "DENP"))
@@ -44,9 +37,7 @@ Public Class StockAdjustmentTests
                            frm.mblnTenpoFree = True
                            frm.mudtTENPO_SET = {3, 5}
                            frm.mintTENPO_Free_MAX = 2
-                           frm.gPara基本(29).blnWhereFlag = True
-                           frm.gPara基本(29).lngFrom = 1
-                           frm.gPara基本(29).lngTo = 1
+                           frm.Filter(29, 1, 1)
                        End Sub).gdtbOutTableT
     End Function
 

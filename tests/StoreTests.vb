@@ -17,15 +17,9 @@ Public Class StoreTests
     Public Sub TransfersKeepTheDateTheStoreAndTheOtherStoreRange()
         Transfers()
         Dim found As DataTable = Run(38, Sub(frm)
-                                             For Each item In {1, 3, 23}
-                                                 frm.gPara基本(item).blnWhereFlag = True
-                                             Next
-                                             frm.gPara基本(1).lngFrom = 20260101
-                                             frm.gPara基本(1).lngTo = 20260131
-                                             frm.gPara基本(3).lngFrom = 3
-                                             frm.gPara基本(3).lngTo = 3
-                                             frm.gPara基本(23).lngFrom = 1
-                                             frm.gPara基本(23).lngTo = 5
+                                             frm.Filter(1, 20260101, 20260131)
+                                             frm.Filter(3, 3, 3)
+                                             frm.Filter(23, 1, 5)
                                              frm.gPara取得M(9).blnGetFlag = True
                                          End Sub).gdtbOutTableM
         Assert.Equal("1,5", Column(found, "DENP"))
@@ -36,9 +30,7 @@ Public Class StoreTests
         Transfers()
         Dim found As DataTable = Run(38, Sub(frm)
                                              frm.gblnInBRILALIO = True
-                                             frm.gPara基本(4).blnWhereFlag = True
-                                             frm.gPara基本(4).lngFrom = 9
-                                             frm.gPara基本(4).lngTo = 9
+                                             frm.Filter(4, 9, 9)
                                              frm.gPara取得M(3).blnGetFlag = True
                                              frm.gPara取得M(4).blnGetFlag = True
                                              frm.gPara取得M(9).blnGetFlag = True
@@ -58,9 +50,7 @@ Public Class StoreTests
         Dim adjustments = Function(errors As Boolean, all As Boolean) Run(39, Sub(frm)
                                                                                    frm.gblnTNAERR = errors
                                                                                    frm.gblnTANATZ_ALL = all
-                                                                                   frm.gPara基本(31).blnWhereFlag = True
-                                                                                   frm.gPara基本(31).strFrom = "A"
-                                                                                   frm.gPara基本(31).strTo = "C"
+                                                                                   frm.Filter(31, "A", "C")
                                                                                    frm.gPara取得M(4).blnGetFlag = True
                                                                                End Sub).gdtbOutTableM
         Assert.Equal("1", Column(adjustments(False, False), "DENP"))
@@ -74,12 +64,8 @@ Public Class StoreTests
              {1, 20260110, 5, 1, 1}, {1, 20260110, 3, 2, 1}, {1, 20260111, 4, 3, 1},
              {1, 20260301, 3, 4, 1}, {1, 20260110, 9, 5, 1}, {2, 20260110, 3, 6, 1})
         Dim found As DataTable = Run(89, Sub(frm)
-                                             frm.gPara基本(1).blnWhereFlag = True
-                                             frm.gPara基本(1).lngFrom = 20260101
-                                             frm.gPara基本(1).lngTo = 20260131
-                                             frm.gPara基本(3).blnWhereFlag = True
-                                             frm.gPara基本(3).lngFrom = 1
-                                             frm.gPara基本(3).lngTo = 5
+                                             frm.Filter(1, 20260101, 20260131)
+                                             frm.Filter(3, 1, 5)
                                              frm.gPara基本(3).intOrderBy = 1
                                              frm.gPara取得M(6).blnGetFlag = True
                                          End Sub).gdtbOutTableM
