@@ -80,6 +80,19 @@ Public Module Db
         frm.gPara基本(item).strTo = strTo
     End Sub
 
+    ''' <summary>
+    ''' Checks totals read without and with the GYO item: the key columns, with GYO between
+    ''' keysBeforeGYO and keysAfterGYO, and the rows of slips 20 (two lines, the earlier date) and
+    ''' 10, one a slip and then one a line, in mstrSORT's key order.
+    ''' </summary>
+    Public Sub AssertSlipsThenLines(ByVal bySlip As DataTable, ByVal byLine As DataTable, ByVal keysBeforeGYO As String, ByVal keysAfterGYO As String)
+        Assert.Equal(keysBeforeGYO & keysAfterGYO, Names(bySlip))
+        Assert.Equal("20,10", Column(bySlip, "DENP"))
+        Assert.Equal(keysBeforeGYO & ",GYO" & keysAfterGYO, Names(byLine))
+        Assert.Equal("20,20,10", Column(byLine, "DENP"))
+        Assert.Equal("1,2,1", Column(byLine, "GYO"))
+    End Sub
+
     ''' <summary>The values of one column, row by row, as text.</summary>
     Public Function Column(ByVal rows As DataTable, ByVal name As String) As String
         Return String.Join(",", rows.Rows.Cast(Of DataRow).Select(Function(r) r(name).ToString().Trim()))

@@ -58,18 +58,8 @@ Public Class PurchaseTests
     End Function
 
     <Fact>
-    Public Sub TotalsWithoutGYOHaveOneRowASlipInKeyOrder()
-        Dim found As DataTable = Totals(False)
-        Assert.Equal("KAISYA,S_DATE,TENPO,KUBN,SIIRE,SEQ,DDATE,DENP", Names(found))
-        Assert.Equal("20,10", Column(found, "DENP"))
-    End Sub
-
-    <Fact>
-    Public Sub TotalsWithGYOHaveOneRowALine()
-        Dim found As DataTable = Totals(True)
-        Assert.Equal("KAISYA,S_DATE,TENPO,KUBN,SIIRE,SEQ,DDATE,DENP,GYO", Names(found))
-        Assert.Equal("20,20,10", Column(found, "DENP"))
-        Assert.Equal("1,2,1", Column(found, "GYO"))
+    Public Sub TotalsHaveOneRowASlipWithoutGYOAndOneALineWithItInKeyOrder()
+        AssertSlipsThenLines(Totals(False), Totals(True), "KAISYA,S_DATE,TENPO,KUBN,SIIRE,SEQ,DDATE,DENP", "")
     End Sub
 
 End Class
