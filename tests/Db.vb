@@ -26,6 +26,16 @@ Public Module Db
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The masters that the joins read: departments 10 and 20 in BUMON groups 100 and 200, which
+    ''' BUNRI puts in classes 9 and 8; stores 3, 5 and 9 that TENPO maps to 903, 905 and 909.
+    ''' </summary>
+    Public Sub Masters()
+        Rows("BUMON", "KAISYA,CD,GRUP", {1, 10, 100}, {1, 20, 200})
+        Rows("BUNRI", "KAISYA,CD,GRUP", {1, 100, 9}, {1, 200, 8})
+        Rows("TENPO", "KAISYA,CD,SCD", {1, 3, 903}, {1, 5, 905}, {1, 9, 909})
+    End Sub
+
     ''' <summary>The settings file that ships beside the library.</summary>
     Public ReadOnly Shipped As String = IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Setting.xml"))
 

@@ -9,8 +9,7 @@ Public Class JYTZMTests
              {1, 20260301, 3, 4, 4, 1, 0, 10, "B"},
              {1, 20260110, 3, 5, 5, 1, 0, 20, "B"},
              {1, 20260110, 3, 6, 6, 1, 0, 10, "C"})
-        Rows("BUMON", "KAISYA,CD,GRUP", {1, 10, 100}, {1, 20, 200})
-        Rows("BUNRI", "KAISYA,CD,GRUP", {1, 100, 9}, {1, 200, 8})
+        Masters()
     End Sub
 
     <Fact>

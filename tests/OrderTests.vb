@@ -22,8 +22,7 @@ Public Class OrderTests
              {1, 20251201, 20260115, 3, 1, 7, 3, 1, 333, 10, 0},
              {1, 20251201, 20251205, 3, 1, 7, 4, 1, 111, 10, 0})
         Rows("SYOHN_H", "KAISYA,TENPO,CD,HCODE", {1, 3, 111, "H-111"}, {1, 3, 222, "H-222"})
-        Rows("BUMON", "KAISYA,CD,GRUP", {1, 10, 100}, {1, 20, 200})
-        Rows("BUNRI", "KAISYA,CD,GRUP", {1, 100, 9}, {1, 200, 8})
+        Masters()
     End Sub
 
     <Fact>

@@ -10,10 +10,8 @@ Public Class PurchaseTests
              {1, 20260110, 9, 0, 0, 5, 1, 10, 111},
              {1, 20260110, 3, 0, 0, 6, 1, 20, 111},
              {1, 20260110, 3, 0, 0, 7, 1, 10, 222})
-        Rows("BUMON", "KAISYA,CD,GRUP", {1, 10, 100}, {1, 20, 200})
-        Rows("BUNRI", "KAISYA,CD,GRUP", {1, 100, 9}, {1, 200, 8})
+        Masters()
         Rows("SYOHN", "KAISYA,TENPO,CD,CLASS", {1, 3, 111, 1}, {1, 5, 111, 1}, {1, 3, 222, 2})
-        Rows("TENPO", "KAISYA,CD,SCD", {1, 3, 903}, {1, 5, 905})
         Rows("SITZT", "KAISYA,S_DATE,TENPO,KUBN,SIIRE,SEQ,DDATE,DENP,GYO,DENPR,DELDATE",
              {1, 20260111, 3, 1, 7, 0, 0, 10, 1, 1, 0},
              {1, 20260110, 3, 1, 7, 0, 0, 20, 1, 1, 0},

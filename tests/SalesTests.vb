@@ -7,9 +7,7 @@ Public Class SalesTests
              {1, 20260110, 5, 1, 1, 0, 0, 2, 1, 0, 10},
              {1, 20260110, 3, 1, 1, 0, 0, 3, 1, 0, 20},
              {1, 20260110, 7, 1, 1, 0, 0, 4, 1, 0, 10})
-        Rows("BUMON", "KAISYA,CD,GRUP", {1, 10, 100}, {1, 20, 200})
-        Rows("BUNRI", "KAISYA,CD,GRUP", {1, 100, 9}, {1, 200, 8})
-        Rows("TENPO", "KAISYA,CD,SCD", {1, 3, 903}, {1, 5, 905})
+        Masters()
     End Sub
 
     ''' <summary>Stores 3 and 5 (free list, or 903 to 905 through TENPO Z), group 9 of BUNRI.</summary>

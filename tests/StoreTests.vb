@@ -8,9 +8,7 @@ Public Class StoreTests
              {1, 20260110, 3, 9, 0, 0, 3, 1, 10},
              {1, 20260301, 3, 5, 0, 0, 4, 1, 10},
              {1, 20260110, 3, 5, 0, 0, 5, 1, 20})
-        Rows("TENPO", "KAISYA,CD,SCD", {1, 3, 903}, {1, 5, 905}, {1, 9, 909})
-        Rows("BUMON", "KAISYA,CD,GRUP", {1, 10, 100}, {1, 20, 200})
-        Rows("BUNRI", "KAISYA,CD,GRUP", {1, 100, 9}, {1, 200, 8})
+        Masters()
     End Sub
 
     <Fact>
