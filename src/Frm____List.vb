@@ -29,17 +29,26 @@ Partial Public Class mFrmモニター明細
                 Case 1 : mstrSQLM_Order = mstrSQLM_Order & " A.S_DATE , "
                 Case 2 : mstrSQLM_Order = mstrSQLM_Order & " A.UTIME  , "
                 Case 3 : mstrSQLM_Order = mstrSQLM_Order & " A.TENPO  , "
-                Case 4 : mstrSQLM_Order = mstrSQLM_Order & " C.GRUP   , "
-                Case 5 : mstrSQLM_Order = mstrSQLM_Order & " B.GRUP   , "
+                Case 4
+                    If mblnTable(1) = False Then Call subBUMON_Add()
+                    If mblnTable(2) = False Then Call subBUNRI_Add()
+                    mstrSQLM_Order = mstrSQLM_Order & " C.GRUP   , "
+                Case 5
+                    If mblnTable(1) = False Then Call subBUMON_Add()
+                    mstrSQLM_Order = mstrSQLM_Order & " B.GRUP   , "
                 Case 6 : mstrSQLM_Order = mstrSQLM_Order & " A.BUMON  , "
                 Case 7 : mstrSQLM_Order = mstrSQLM_Order & " A.SIIRE  , "
                 Case 8 : mstrSQLM_Order = mstrSQLM_Order & " A.MAKER  , "
-                Case 9 : mstrSQLM_Order = mstrSQLM_Order & " D.CLASS  , "
+                Case 9
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
+                    mstrSQLM_Order = mstrSQLM_Order & " D.CLASS  , "
                 Case 10 : mstrSQLM_Order = mstrSQLM_Order & " A.JAN    , "
                 Case 11 : mstrSQLM_Order = mstrSQLM_Order & " A.TANTO  , "
                 Case 12 : mstrSQLM_Order = mstrSQLM_Order & " A.KYAKU  , "
                 Case 13 : mstrSQLM_Order = mstrSQLM_Order & " A.KYKSO  , "
-                Case 14 : mstrSQLM_Order = mstrSQLM_Order & " D.SYUKYU , "
+                Case 14
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
+                    mstrSQLM_Order = mstrSQLM_Order & " D.SYUKYU , "
                 Case 15 : mstrSQLM_Order = mstrSQLM_Order & " A.REGNO  , "
                 ' This code and other codes without text add no sort key, even when chosen.
                 Case 16 :

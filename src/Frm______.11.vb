@@ -321,11 +321,14 @@ Partial Public Class mFrmモニター明細
                     mstrSQLM_Order = mstrSQLM_Order & " A.TENPO  , "
 
                 ' Sorting on C.GRUP, B.GRUP, D.CLASS or D.SYUKYU needs those aliases in the FROM
-                ' list. This method does not add them itself.
+                ' list. Their join is added here when no filter has added it.
                 Case 4 '分類
+                    If mblnTable(1) = False Then Call subBUMON_Add()
+                    If mblnTable(2) = False Then Call subBUNRI_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " C.GRUP   , "
 
                 Case 5 '部門
+                    If mblnTable(1) = False Then Call subBUMON_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " B.GRUP   , "
 
                 Case 6 '課
@@ -338,6 +341,7 @@ Partial Public Class mFrmモニター明細
                     mstrSQLM_Order = mstrSQLM_Order & " A.MAKER  , "
 
                 Case 9 '品種A
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.CLASS  , "
 
                 Case 10 'JANｺｰﾄﾞ
@@ -349,6 +353,7 @@ Partial Public Class mFrmモニター明細
                 Case 12 '取組
                 Case 13
                 Case 14 '品種D
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.SYUKYU , "
 
                 Case 15 'RANK

@@ -60,8 +60,11 @@ Partial Public Class mFrmモニター明細
                 Case 3      ' 店舗
                     mstrSQLM_Order = mstrSQLM_Order & " A.TENPO  , "
                 Case 4      ' 統括        Ｖｆには存在しない項目
+                    If mblnTable(1) = False Then Call subBUMON_Add()
+                    If mblnTable(2) = False Then Call subBUNRI_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " C.GRUP   , "
                 Case 5      ' 部門
+                    If mblnTable(1) = False Then Call subBUMON_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " B.GRUP   , "
                 Case 6      ' 部課
                     mstrSQLM_Order = mstrSQLM_Order & " A.BUMON  , "
@@ -70,6 +73,7 @@ Partial Public Class mFrmモニター明細
                 Case 8      ' メーカー     Ｖｆ元売上データ - 得意先
                     mstrSQLM_Order = mstrSQLM_Order & " A.MAKER  , "
                 Case 9      ' クラス       Ｖｆには存在しない項目
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.CLASS  , "
                 Case 10     ' ＪＡＮコード 商品別売上データ - 得意先
                     mstrSQLM_Order = mstrSQLM_Order & " A.JAN    , "
@@ -80,6 +84,7 @@ Partial Public Class mFrmモニター明細
                 Case 13     ' 客層コード  Ｖｆ商品別売上データ 得意先
                     mstrSQLM_Order = mstrSQLM_Order & " A.KYKSO  , "
                 Case 14     ' 集約コード
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.SYUKYU , "
                 Case 15     ' レジ機
                     mstrSQLM_Order = mstrSQLM_Order & " A.REGNO  , "

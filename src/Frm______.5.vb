@@ -320,9 +320,12 @@ Partial Public Class mFrmモニター明細
                     mstrSQLM_Order = mstrSQLM_Order & " A.TENPO  , "
 
                 Case 4
+                    If mblnTable(1) = False Then Call subBUMON_Add()
+                    If mblnTable(2) = False Then Call subBUNRI_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " C.GRUP   , "
 
                 Case 5
+                    If mblnTable(1) = False Then Call subBUMON_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " B.GRUP   , "
 
                 Case 6
@@ -333,6 +336,7 @@ Partial Public Class mFrmモニター明細
 
                 Case 8
                 Case 9
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.CLASS  , "
 
                 Case 10
@@ -344,6 +348,7 @@ Partial Public Class mFrmモニター明細
                 Case 12
                 Case 13
                 Case 14
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.SYUKYU , "
 
                 Case 15

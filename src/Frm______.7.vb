@@ -378,12 +378,14 @@ Partial Public Class mFrmモニター明細
                 Case 2
                 Case 3
                     mstrSQLM_Order = mstrSQLM_Order & " A.TENPO  , "
-                ' No join routine is called while the sort list is built. Sorting by items 4, 5, 9
-                ' or 14 (B, C and D columns) therefore relies on those tables already being
-                ' joined, for example by a filter on the same item.
+                ' Sorting by items 4, 5, 9 or 14 (B, C and D columns) adds their join when no
+                ' filter has added it.
                 Case 4
+                    If mblnTable(1) = False Then Call subBUMON_Add()
+                    If mblnTable(2) = False Then Call subBUNRI_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " C.GRUP   , "
                 Case 5
+                    If mblnTable(1) = False Then Call subBUMON_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " B.GRUP   , "
                 Case 6
                     mstrSQLM_Order = mstrSQLM_Order & " A.BUMON  , "
@@ -392,6 +394,7 @@ Partial Public Class mFrmモニター明細
                 Case 8
                     mstrSQLM_Order = mstrSQLM_Order & " A.MAKER  , "
                 Case 9
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.CLASS  , "
                 Case 10
                     mstrSQLM_Order = mstrSQLM_Order & " A.JAN    , "
@@ -400,6 +403,7 @@ Partial Public Class mFrmモニター明細
                 Case 12
                 Case 13
                 Case 14
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.SYUKYU , "
                 Case 15
                 Case 16

@@ -25,11 +25,14 @@ Partial Public Class mFrmモニター明細
 					
 				Case 4
 					
+					If mblnTable(1) = False Then Call subBUMON_Add()
+					If mblnTable(2) = False Then Call subBUNRI_Add()
 					mstrSQLM_Order = mstrSQLM_Order & " C.GRUP  " & " , "
 					
 					'商品グルーピング
 				Case 5
 					
+					If mblnTable(1) = False Then Call subBUMON_Add()
 					mstrSQLM_Order = mstrSQLM_Order & " B.GRUP  " & " , "
 					
 					'部門
@@ -50,6 +53,7 @@ Partial Public Class mFrmモニター明細
 					'クラス
 				Case 9
 					
+					If mblnTable(3) = False Then Call subSYOHN_Add()
 					mstrSQLM_Order = mstrSQLM_Order & " D.CLASS " & " , "
 					
 					'ジャン
@@ -70,6 +74,7 @@ Partial Public Class mFrmモニター明細
 					'出荷先区分
 				Case 14
 					
+					If mblnTable(3) = False Then Call subSYOHN_Add()
 					mstrSQLM_Order = mstrSQLM_Order & " D.SYUKYU" & " , "
 					
 					'伝票区分

@@ -370,11 +370,14 @@ Partial Public Class mFrmモニター明細
                     mstrSQLM_Order = mstrSQLM_Order & " J.TENPO  , "
 
                 Case 4          '部門分類F-T
-                    ' C.GRUP, B.GRUP, D.CLASS and D.SYUKYU work only if the matching join was
-                    ' added to the From text. This routine never adds joins itself.
+                    ' C.GRUP, B.GRUP, D.CLASS and D.SYUKYU need their join in the From text. It is
+                    ' added here when no filter has added it.
+                    If mblnTable(1) = False Then subBUMON_Add()
+                    If mblnTable(2) = False Then subBUNRI_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " C.GRUP   , "
 
                 Case 5          '部門大分類 F-T
+                    If mblnTable(1) = False Then subBUMON_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " B.GRUP   , "
 
                 Case 6          '部門
@@ -387,6 +390,7 @@ Partial Public Class mFrmモニター明細
                     mstrSQLM_Order = mstrSQLM_Order & " A.MAKER  , "
 
                 Case 9          '商品群
+                    If mblnTable(3) = False Then subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.CLASS  , "
 
                 Case 10     'JANコード
@@ -400,6 +404,7 @@ Partial Public Class mFrmモニター明細
 
                 Case 13         '在庫管理コード
                 Case 14         '襖区分
+                    If mblnTable(3) = False Then subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.SYUKYU , "
 
                 Case 15         '全店在庫コード

@@ -71,10 +71,13 @@ Partial Public Class mFrmモニター明細
 
                     '*** 中分類
                 Case 4
+                    If mblnTable(1) = False Then Call subBUMON_Add()
+                    If mblnTable(2) = False Then Call subBUNRI_Add()
                     mstrSQLM_Order += " C.GRUP   , "
 
                     '*** 小分類
                 Case 5
+                    If mblnTable(1) = False Then Call subBUMON_Add()
                     mstrSQLM_Order += " B.GRUP   , "
 
                     '*** 部門
@@ -91,6 +94,7 @@ Partial Public Class mFrmモニター明細
 
                     '*** 分類
                 Case 9
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order += " D.CLASS  , "
 
                     '*** コード
@@ -111,6 +115,7 @@ Partial Public Class mFrmモニター明細
 
                     '*** 取引先
                 Case 14
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order += " D.SYUKYU , "
 
                     '*** 登録番号

@@ -25,8 +25,11 @@ Partial Public Class mFrmモニター明細
 				Case 3
 					mstrSQLM_Order = mstrSQLM_Order & " A.TENPO  , " 
 				Case 4
+					If mblnTable(1) = False Then Call subBUMON_Add()
+					If mblnTable(2) = False Then Call subBUNRI_Add()
 					mstrSQLM_Order = mstrSQLM_Order & " C.GRUP   , " 
 				Case 5
+					If mblnTable(1) = False Then Call subBUMON_Add()
 					mstrSQLM_Order = mstrSQLM_Order & " B.GRUP   , " 
 				Case 6
 					mstrSQLM_Order = mstrSQLM_Order & " A.BUMON  , " 
@@ -35,6 +38,7 @@ Partial Public Class mFrmモニター明細
 				Case 8
 					mstrSQLM_Order = mstrSQLM_Order & " A.MAKER  , " 
 				Case 9
+					If mblnTable(3) = False Then Call subSYOHN_Add()
 					mstrSQLM_Order = mstrSQLM_Order & " D.CLASS  , " 
 				Case 10
 					mstrSQLM_Order = mstrSQLM_Order & " A.JAN    , " 
@@ -43,6 +47,7 @@ Partial Public Class mFrmモニター明細
 				Case 12
 				Case 13
 				Case 14
+					If mblnTable(3) = False Then Call subSYOHN_Add()
 					mstrSQLM_Order = mstrSQLM_Order & " D.SYUKYU , " 
 				Case 15
 				Case 16

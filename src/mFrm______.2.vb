@@ -485,8 +485,11 @@ Partial Public Class mFrmモニター明細
                 Case 3      ' TENPO
                     mstrSQLM_Order = mstrSQLM_Order & " A.TENPO  , "
                 Case 4      ' GRUP(別管理)
+                    If mblnTable(1) = False Then Call subBUMON_Add()
+                    If mblnTable(2) = False Then Call subBUNRI_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " C.GRUP   , "
                 Case 5      ' グリュープコード(D)
+                    If mblnTable(1) = False Then Call subBUMON_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " B.GRUP   , "
                 Case 6      ' 部門
                     mstrSQLM_Order = mstrSQLM_Order & " A.BUMON  , "
@@ -495,6 +498,7 @@ Partial Public Class mFrmモニター明細
                 Case 8      ' ＭＡＫＥＲ
                     mstrSQLM_Order = mstrSQLM_Order & " A.MAKER  , "
                 Case 9      ' 商品クラス
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.CLASS  , "
                 Case 10      ' ＪＡＮ
                     mstrSQLM_Order = mstrSQLM_Order & " A.JAN    , "
@@ -503,6 +507,7 @@ Partial Public Class mFrmモニター明細
                 Case 12      ' 顧客コード
                 Case 13      ' 区分
                 Case 14      ' 集休
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.SYUKYU , "
                 Case 15      ' 在庫区分
                 Case 16      ' サイズ区分

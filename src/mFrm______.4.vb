@@ -50,8 +50,11 @@ Partial Public Class mFrmモニター明細
                 Case 3          '店舗
                     mstrSQLM_Order = mstrSQLM_Order & " A.TENPO  , "
                 Case 4          '卓番
+                    If mblnTable(1) = False Then Call subBUMON_Add()
+                    If mblnTable(2) = False Then Call subBUNRI_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " C.GRUP   , "
                 Case 5          '品目グループ
+                    If mblnTable(1) = False Then Call subBUMON_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " B.GRUP   , "
                 Case 6          '部門
                     mstrSQLM_Order = mstrSQLM_Order & " A.BUMON  , "
@@ -60,6 +63,7 @@ Partial Public Class mFrmモニター明細
                 Case 8          '製造元
                     mstrSQLM_Order = mstrSQLM_Order & " A.MAKER  , "
                 Case 9          '売上分類
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.CLASS  , "
                 Case 10         'ＪＡＮコード
                     mstrSQLM_Order = mstrSQLM_Order & " A.JAN    , "
@@ -68,6 +72,7 @@ Partial Public Class mFrmモニター明細
                 Case 12         'お客様数
                 Case 13         '客層
                 Case 14         '従者
+                    If mblnTable(3) = False Then Call subSYOHN_Add()
                     mstrSQLM_Order = mstrSQLM_Order & " D.SYUKYU , "
                 Case 15         '伝票備考
                 Case 16         '棚番

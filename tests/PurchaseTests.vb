@@ -46,6 +46,15 @@ Public Class PurchaseTests
         Assert.Equal("903,903,903", Column(frm.gdtbOutTableT, "TENPO"))
     End Sub
 
+    <Fact>
+    Public Sub ASortByTheBUNRIGroupJoinsItsMastersWithoutAFilter()
+        Dim found As DataTable = Run(36, Sub(frm)
+                                             frm.gPara基本(4).intOrderBy = 1
+                                             frm.gPara取得M(9).blnGetFlag = True
+                                         End Sub).gdtbOutTableM
+        Assert.Equal("6,1,3,4,5,7", Column(found, "DENP"))
+    End Sub
+
     Private Function Totals(ByVal withGYO As Boolean) As DataTable
         Return Run(36, Sub(frm)
                            frm.gblnGeT明細 = False
