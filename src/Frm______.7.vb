@@ -412,7 +412,7 @@ Partial Public Class mFrmモニター明細
                 Case 18
                     mstrSQLM_Order = mstrSQLM_Order & " A.KUBN   , "
                 Case 19
-                    mstrSQLM_Order = mstrSQLM_Order & " A.HAKUBN   , "
+                    mstrSQLM_Order = mstrSQLM_Order & " A.HAHOU  , "
                 Case 20
                 Case 21
                     mstrSQLM_Order = mstrSQLM_Order & " A.TOKUBAI   , "

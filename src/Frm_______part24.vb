@@ -243,7 +243,7 @@ Partial Public Class mFrmモニター明細
                 '***  「新規客」
                 mstrSQLT_Where += "  AND A.KUBN = 30 "
 
-            Case 2166
+            Case 2
                 '***  「入金処理」
                 mstrSQLT_Where += "  AND A.KUBN  IN ( 1 , 2 , 25 , 23 , 24 , 27 , 61 ) "
 

@@ -16,25 +16,26 @@ Public Class OrderTests
     End Sub
 
     Private Sub Orders()
-        Rows("HACYU", "KAISYA,S_DATE,SIDATE,TENPO,KUBN,SIIRE,DENP,GYO,JAN,BUMON,DELDATE",
-             {1, 20260110, 20260112, 3, 1, 7, 1, 1, 111, 10, 0},
-             {1, 20251201, 0, 3, 1, 7, 2, 1, 222, 20, 0},
-             {1, 20251201, 20260115, 3, 1, 7, 3, 1, 333, 10, 0},
-             {1, 20251201, 20251205, 3, 1, 7, 4, 1, 111, 10, 0})
+        Rows("HACYU", "KAISYA,S_DATE,SIDATE,TENPO,KUBN,SIIRE,DENP,GYO,JAN,BUMON,DELDATE,HAHOU,HAKUBN",
+             {1, 20260110, 20260112, 3, 1, 7, 1, 1, 111, 10, 0, 3, 1},
+             {1, 20251201, 0, 3, 1, 7, 2, 1, 222, 20, 0, 0, 0},
+             {1, 20251201, 20260115, 3, 1, 7, 3, 1, 333, 10, 0, 1, 3},
+             {1, 20251201, 20251205, 3, 1, 7, 4, 1, 111, 10, 0, 2, 2})
         Rows("SYOHN_H", "KAISYA,TENPO,CD,HCODE", {1, 3, 111, "H-111"}, {1, 3, 222, "H-222"})
         Masters()
     End Sub
 
     <Fact>
-    Public Sub OrderEntryFiltersByGroupAndReadsTheHCODEOfSYOHN_H()
+    Public Sub OrderEntryFiltersByGroupSortsByHAHOUAndReadsTheHCODEOfSYOHN_H()
         Orders()
         Dim found As DataTable = Run(33, Sub(frm)
                                              frm.Filter(4, 9, 9)
+                                             frm.gPara基本(19).intOrderBy = 1
                                              frm.gPara取得M(6).blnGetFlag = True
                                              frm.gPara取得M(66).blnGetFlag = True
                                          End Sub).gdtbOutTableM
-        Assert.Equal("1,3,4", Column(found, "DENP"))
-        Assert.Equal("H-111,,H-111", Column(found, "HCODE"))
+        Assert.Equal("3,4,1", Column(found, "DENP"))
+        Assert.Equal(",H-111,H-111", Column(found, "HCODE"))
     End Sub
 
     <Fact>

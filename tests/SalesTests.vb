@@ -55,15 +55,18 @@ Public Class SalesTests
         Assert.Equal("10,0", Column(found, "BUMON"))
     End Sub
 
-    Private Function Totals(ByVal withGYO As Boolean) As DataTable
+    Private Function Totals(ByVal withGYO As Boolean, Optional ByVal type As Integer = 0) As DataTable
         Rows("URTZT", "KAISYA,S_DATE,TENPO,REGNO,KUBN,KYAKU,DDATE,DENP,GYO,DKUBN,DELDATE,DATA13",
              {1, 20260111, 3, 1, 1, 0, 0, 10, 1, 0, 0, 1},
              {1, 20260110, 3, 1, 1, 0, 0, 20, 1, 0, 0, 1},
              {1, 20260110, 3, 1, 1, 0, 0, 20, 2, 0, 0, 1},
-             {1, 20260109, 3, 1, 1, 0, 0, 30, 1, 0, 0, 2})
+             {1, 20260109, 3, 1, 1, 0, 0, 30, 1, 0, 0, 2},
+             {1, 20260112, 3, 1, 30, 0, 0, 40, 1, 0, 0, 1},
+             {1, 20260112, 3, 1, 25, 0, 0, 50, 1, 0, 0, 1})
         Return Run(34, Sub(frm)
                            frm.gblnGeT明細 = False
                            frm.gblnGet合計 = True
+                           frm.gintURTZT_Type = type
                            frm.gPara取得T(10).blnGetFlag = withGYO
                            frm.Filter(29, 1, 1)
                        End Sub).gdtbOutTableT
@@ -72,6 +75,8 @@ Public Class SalesTests
     <Fact>
     Public Sub TotalsHaveOneRowASlipWithoutGYOAndOneALineWithItInKeyOrder()
         AssertSlipsThenLines(Totals(False), Totals(True), "KAISYA,S_DATE,TENPO,REGNO,KUBN,KYAKU,DDATE,DENP", ",DKUBN")
+        ' Type 2, payments, keeps the payment kinds such as 25 and leaves out new customers (30).
+        Assert.Equal("20,10,50", Column(Totals(False, 2), "DENP"))
     End Sub
 
 End Class
