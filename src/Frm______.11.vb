@@ -236,7 +236,7 @@ Partial Public Class mFrmモニター明細
                             If Trim(.strFrom) = Trim(.strTo) Then
                                 ' Single quotes are doubled so a value such as O'NEIL stays inside
                                 ' the SQL literal.
-                                mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.HINBAN , 0) = '" & Replace(Trim(.strFrom), "'", "''") & "'"
+                                mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.HINBAN , ' ') = '" & Replace(Trim(.strFrom), "'", "''") & "'"
 
                             ElseIf Trim(.strFrom) = "" And Trim(.strTo) >= "zzzzzzzzzzzzzzz" Then
 

@@ -277,7 +277,7 @@ Partial Public Class mFrmモニター明細
                             ' quotes are doubled so that each bound stays one SQL string literal.
                             If Trim(.strFrom) = Trim(.strTo) Then
                                 mstrSQLM_Where = mstrSQLM_Where & _
-                                                 "  AND  NVL(A.HINBAN , 0) = '" & Replace(Trim(.strFrom), "'", "''") & "'"
+                                                 "  AND  NVL(A.HINBAN , ' ') = '" & Replace(Trim(.strFrom), "'", "''") & "'"
                             ElseIf Trim(.strFrom) = "" And Trim(.strTo) >= "zzzzzzzzzzzzzzz" Then
                             Else
                                 ' NVL maps a missing item number to a single space, so such rows

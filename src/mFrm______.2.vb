@@ -356,7 +356,7 @@ Partial Public Class mFrmモニター明細
                             ' each value inside one SQL string literal.
                             If Trim(.strFrom) = Trim(.strTo) Then
                                 mstrSQLM_Where = mstrSQLM_Where _
-                                    & "  AND  NVL(A.HINBAN , 0) = '" _
+                                    & "  AND  NVL(A.HINBAN , ' ') = '" _
                                     & Replace(Trim(.strFrom), "'", "''") & "'"
                             Else
                                 ' This is a string comparison, not a numeric one. An empty From

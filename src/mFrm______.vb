@@ -327,7 +327,7 @@ Partial Public Class mFrmモニター明細
     
                         Case 31
                             If Trim(.strFrom) = Trim(.strTo) Then            '開始終了が同一か
-                                mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.HINBAN , 0) = '" & Replace(Trim(.strFrom), "'", "''") & "'"
+                                mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.HINBAN , ' ') = '" & Replace(Trim(.strFrom), "'", "''") & "'"
                             ElseIf Trim(.strFrom) = "" And Trim(.strTo) >= "zzzzzzzzzzzzzzz" Then '指定なしか
                             Else                                                                  '条件設定あり
                                 mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.HINBAN , ' ' ) BETWEEN '" & Replace(Trim(.strFrom), "'", "''") & "' AND '" & Replace(Trim(.strTo), "'", "''") & "'"
