@@ -119,6 +119,7 @@ Partial Public Class mFrmモニター明細
             ' -1 signals failure and is distinct from a count of 0 rows. gblnCancel is set as
             ' well.
             FncDATA_GetM = -1
+            If rdDataM IsNot Nothing Then rdDataM.Close()
             Exit Function
         End Try
 
@@ -148,6 +149,7 @@ Partial Public Class mFrmモニター明細
             gobjCommDB.psbログ出力ERR("," & gstrPGMID, mstrSQLT, Nothing)
             gblnCancel = True
             FncDATA_GetT = -1
+            If rdDataT IsNot Nothing Then rdDataT.Close()
             Exit Function
         End Try
 
