@@ -378,7 +378,6 @@ Partial Public Class mFrmモニター明細
     End Sub
     Private Sub subKAKUDOUP_Where()
         Dim ii As Integer
-        Dim jj As Integer
 
         ' Reads conditions 1 to 40 only. gPara基本 entries 41 to 50 are never applied to this table.
         For ii = C_日付 To 40

@@ -1,5 +1,4 @@
-Imports clsCommDB.cCommDatabase
-Imports clsCommDB.cConst
+Imports clsCommDB.mclsCommDB
 
 Partial Public Class mFrmモニター明細
     Inherits System.Windows.Forms.Form

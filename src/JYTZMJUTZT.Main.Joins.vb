@@ -1,5 +1,4 @@
-Imports clsCommDB.CmDB
-Imports clsCommDB.CmConst
+Imports clsCommDB.mclsCommDB
 
 Partial Public Class mFrmモニター明細
     Inherits System.Windows.Forms.Form

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports clsCommDB
-Imports clsCommDB.CommDB
+Imports clsCommDB.mclsCommDB
 Partial Public Class mFrmモニター明細
     Inherits System.Windows.Forms.Form
 
