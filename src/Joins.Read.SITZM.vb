@@ -168,11 +168,11 @@ Partial Public Class mFrmモニター明細
         ' condition must be added after this point or they are lost.
         If mblnKAISYA_FT = False Then
             ' NVL makes a null KAISYA compare as company 0.
-            mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) = " & CStr(gintIni会社)
+            mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) = " & gintIni会社
         Else
             ' BETWEEN is inclusive at both ends. If mintKAISYA_F is greater than mintKAISYA_T, no
             ' rows match.
-            mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) BETWEEN " & CStr(mintKAISYA_F) & " AND " & CStr(mintKAISYA_T)
+            mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) BETWEEN " & mintKAISYA_F & " AND " & mintKAISYA_T
         End If
 
         If gblnSIIRE_ERR = False Then

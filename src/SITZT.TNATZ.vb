@@ -210,12 +210,12 @@ Partial Public Class mFrmモニター明細
 							' for DENPR. From greater than To still emits BETWEEN, which matches
 							' no rows.
 							If .lngFrom = .lngTo Then 
-								mstrSQLT_Where = mstrSQLT_Where & "  AND  A.S_DATE = " & CStr( .lngFrom)
+								mstrSQLT_Where = mstrSQLT_Where & "  AND  A.S_DATE = " & .lngFrom
 							Else
 								
 								If .lngFrom = 0 And .lngTo >= 99999999 Then 
 								Else
-									mstrSQLT_Where = mstrSQLT_Where & "  AND  A.S_DATE BETWEEN " & CStr( .lngFrom) & " AND " & CStr( .lngTo)
+									mstrSQLT_Where = mstrSQLT_Where & "  AND  A.S_DATE BETWEEN " & .lngFrom & " AND " & .lngTo
 								End If
 							End If
 							
@@ -234,12 +234,12 @@ Partial Public Class mFrmモニター明細
 								Else
 									
 									If .lngFrom = .lngTo Then 
-										mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO = " & CStr( .lngFrom)
+										mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO = " & .lngFrom
 									Else
 										
 										If .lngFrom = 0 And .lngTo >= 99999 Then 
 										Else
-											mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO  BETWEEN " & CStr( .lngFrom) & " AND " & CStr( .lngTo)
+											mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO  BETWEEN " & .lngFrom & " AND " & .lngTo
 										End If
 									End If
 								End If
@@ -248,12 +248,12 @@ Partial Public Class mFrmモニター明細
 								' In this mode the store filter tests Z.SCD, so the query must
 								' join a table with alias Z.
 								If .lngFrom = .lngTo Then 
-									mstrSQLT_Where = mstrSQLT_Where & "  AND  Z.SCD = " & CStr( .lngFrom)
+									mstrSQLT_Where = mstrSQLT_Where & "  AND  Z.SCD = " & .lngFrom
 								Else
 									
 									If .lngFrom = 0 And .lngTo >= 99999 Then 
 									Else
-										mstrSQLT_Where = mstrSQLT_Where & "  AND  Z.SCD BETWEEN " & CStr( .lngFrom) & " AND " & CStr( .lngTo)
+										mstrSQLT_Where = mstrSQLT_Where & "  AND  Z.SCD BETWEEN " & .lngFrom & " AND " & .lngTo
 									End If
 								End If
 							End If
@@ -267,12 +267,12 @@ Partial Public Class mFrmモニター明細
 							
 							
 							If .lngFrom = .lngTo Then 
-								mstrSQLT_Where = mstrSQLT_Where & "  AND  A.SIIRE = " & CStr( .lngFrom)
+								mstrSQLT_Where = mstrSQLT_Where & "  AND  A.SIIRE = " & .lngFrom
 							Else
 								
 								If .lngFrom = 0 And .lngTo >= 999999 Then 
 								Else
-									mstrSQLT_Where = mstrSQLT_Where & "  AND  A.SIIRE BETWEEN " & CStr( .lngFrom) & " AND " & CStr( .lngTo)
+									mstrSQLT_Where = mstrSQLT_Where & "  AND  A.SIIRE BETWEEN " & .lngFrom & " AND " & .lngTo
 								End If
 							End If
 						Case 8
@@ -284,12 +284,12 @@ Partial Public Class mFrmモニター明細
 							
 							
 							If .lngFrom = .lngTo Then 
-								mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TANTO = " & CStr( .lngFrom)
+								mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TANTO = " & .lngFrom
 							Else
 								
 								If .lngFrom = 0 And .lngTo >= 9999999999 Then 
 								Else
-									mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TANTO BETWEEN " & CStr( .lngFrom) & " AND " & CStr( .lngTo)
+									mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TANTO BETWEEN " & .lngFrom & " AND " & .lngTo
 								End If
 							End If
 						Case 12
@@ -306,24 +306,24 @@ Partial Public Class mFrmモニター明細
 							' rows. S_DATE, TENPO, SIIRE and TANTO have no NVL, so rows with NULL
 							' there never pass their filters.
 							If .lngFrom = .lngTo Then 
-								mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.TNMTNO , 0) = " & CStr( .lngFrom)
+								mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.TNMTNO , 0) = " & .lngFrom
 							Else
 								
 								If .lngFrom = 0 And .lngTo >= 9999 Then 
 								Else
-									mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.TNMTNO , 0 ) BETWEEN " & CStr( .lngFrom) & " AND " & CStr( .lngTo)
+									mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.TNMTNO , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
 								End If
 							End If
 						Case 18
 							
 							
 							If .lngFrom = .lngTo Then 
-								mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.KUBN , 0) = " & CStr( .lngFrom)
+								mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.KUBN , 0) = " & .lngFrom
 							Else
 								
 								If .lngFrom = 0 And .lngTo >= 99 Then 
 								Else
-									mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.KUBN , 0 ) BETWEEN " & CStr( .lngFrom) & " AND " & CStr( .lngTo)
+									mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.KUBN , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
 								End If
 							End If
 						Case 19
@@ -332,12 +332,12 @@ Partial Public Class mFrmモニター明細
 							
 							
 							If .lngFrom = .lngTo Then 
-								mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENP , 0) = " & CStr( .lngFrom)
+								mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENP , 0) = " & .lngFrom
 							Else
 								
 								If .lngFrom = 0 And .lngTo >= 99999999 Then 
 								Else
-									mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENP , 0 ) BETWEEN " & CStr( .lngFrom) & " AND " & CStr( .lngTo)
+									mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENP , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
 								End If
 							End If
 						Case 21
@@ -348,12 +348,12 @@ Partial Public Class mFrmモニター明細
 							
 							
 							If .lngFrom = .lngTo Then 
-								mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DDATE , 0) = " & CStr( .lngFrom)
+								mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DDATE , 0) = " & .lngFrom
 							Else
 								
 								If .lngFrom = 0 And .lngTo >= 99999999 Then 
 								Else
-									mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DDATE , 0 ) BETWEEN " & CStr( .lngFrom) & " AND " & CStr( .lngTo)
+									mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DDATE , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
 								End If
 							End If
 						Case 26
@@ -363,12 +363,12 @@ Partial Public Class mFrmモニター明細
 							
 							
 							If .lngFrom = .lngTo Then 
-								mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENPR , 0) = " & CStr( .lngFrom)
+								mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENPR , 0) = " & .lngFrom
 							Else
 								
 								If .lngFrom = 0 And .lngTo >= 9 Then 
 								Else
-									mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENPR  , 0 ) BETWEEN " & CStr( .lngFrom) & " AND " & CStr( .lngTo)
+									mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENPR  , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
 								End If
 							End If
 						Case 30
@@ -543,9 +543,9 @@ Partial Public Class mFrmモニター明細
 		' is set.
 		If mblnKAISYA_FT = False Then 
 			' The WHERE keyword is written only here. Every later condition must start with AND.
-			mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) = " & CStr(gintIni会社)
+			mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) = " & gintIni会社
 		Else
-			mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) BETWEEN " & CStr(mintKAISYA_F) & " AND " & CStr(mintKAISYA_T)
+			mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) BETWEEN " & mintKAISYA_F & " AND " & mintKAISYA_T
 		End If
 		
 		If gblnTNATZ_ERR = False Then 

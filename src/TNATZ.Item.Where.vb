@@ -235,9 +235,9 @@ Partial Public Class mFrmモニター明細
                             Exit Select
                         End If
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.SDATE = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.SDATE = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.SDATE BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.SDATE BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         '時分秒
                     Case 2
@@ -253,7 +253,7 @@ Partial Public Class mFrmモニター明細
                         lngToDaniji = gPara基本(1).lngTo * 1000000 + gPara基本(i).lngTo
                         ' The same calculation is done on the columns so both sides have the same
                         ' scale.
-                        mstrSQLM_Where = mstrSQLM_Where & "  AND  (A.SDATE * 1000000) + A.STIME  BETWEEN " & CStr(lngFromDaniji) & " AND " & CStr(lngToDaniji)
+                        mstrSQLM_Where = mstrSQLM_Where & "  AND  (A.SDATE * 1000000) + A.STIME  BETWEEN " & lngFromDaniji & " AND " & lngToDaniji
                         '店
                     Case 3
                         If gblnInBRILALIO = False Then
@@ -263,24 +263,24 @@ Partial Public Class mFrmモニター明細
                                 mstrSQLM_Where = mstrSQLM_Where & "  AND  A.TENPO  " & mstrWhereInTenpo
                             Else
                                 If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                                    mstrSQLM_Where = mstrSQLM_Where & "  AND  A.TENPO = " & CStr(gPara基本(i).lngFrom)
+                                    mstrSQLM_Where = mstrSQLM_Where & "  AND  A.TENPO = " & gPara基本(i).lngFrom
                                 Else
                                     ' From 0 with To at 99999 or more means all stores, so no
                                     ' condition is added.
                                     If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 99999 Then
                                     Else
-                                        mstrSQLM_Where = mstrSQLM_Where & "  AND  A.TENPO  BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                                        mstrSQLM_Where = mstrSQLM_Where & "  AND  A.TENPO  BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                                     End If
                                 End If
                             End If
                         Else
                             If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                                mstrSQLM_Where = mstrSQLM_Where & "  AND  Z.SCD = " & CStr(gPara基本(i).lngFrom)
+                                mstrSQLM_Where = mstrSQLM_Where & "  AND  Z.SCD = " & gPara基本(i).lngFrom
                             Else
                                 ' The same all-stores rule applies to test stores.
                                 If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 99999 Then
                                 Else
-                                    mstrSQLM_Where = mstrSQLM_Where & "  AND  Z.SCD BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                                    mstrSQLM_Where = mstrSQLM_Where & "  AND  Z.SCD BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                                 End If
                             End If
                         End If
@@ -298,9 +298,9 @@ Partial Public Class mFrmモニター明細
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
                             ' Rows with a null GRUP are matched as group 0, so a range that starts
                             ' at 0 also includes them.
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(C.GRUP, 0 ) = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(C.GRUP, 0 ) = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(C.GRUP, 0 ) BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(C.GRUP, 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         '部門グループ
                     Case 5
@@ -309,30 +309,30 @@ Partial Public Class mFrmモニター明細
                             Call subBUMON_Add()
                         End If
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(B.GRUP , 0 ) = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(B.GRUP , 0 ) = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(B.GRUP , 0 ) BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(B.GRUP , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         '部門
                     Case 6
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.BUMON = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.BUMON = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.BUMON BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.BUMON BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         '仕入先
                     Case 7
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.SIIRE = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.SIIRE = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.SIIRE BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.SIIRE BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         'メーカー
                     Case 8
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.MAKER = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.MAKER = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.MAKER BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.MAKER BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         '商品分類
                     Case 9
@@ -341,23 +341,23 @@ Partial Public Class mFrmモニター明細
                             Call subSYOHN_Add()
                         End If
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(D.CLASS , 0 ) = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(D.CLASS , 0 ) = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(D.CLASS , 0 ) BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(D.CLASS , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         'JANコード
                     Case 10
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.JAN   = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.JAN   = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.JAN   BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.JAN   BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         '担当者
                     Case 11
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.TANTO = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.TANTO = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.TANTO BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  A.TANTO BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
 
                         '処理区分,調整内容区分
@@ -374,9 +374,9 @@ Partial Public Class mFrmモニター明細
                             Call subSYOHN_Add()
                         End If
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(D.SYUKYU , 0) = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(D.SYUKYU , 0) = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(D.SYUKYU , 0 ) BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(D.SYUKYU , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         '仮伝票
 
@@ -385,23 +385,23 @@ Partial Public Class mFrmモニター明細
                         '棚番号
                     Case 16
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.TANA , 0) = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.TANA , 0) = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.TANA , 0 ) BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.TANA , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         'HTNO
                     Case 17
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.HTNO , 0) = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.HTNO , 0) = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.HTNO , 0 ) BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.HTNO , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         '処理区分,調整内容区分
                     Case 18
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.KUBN , 0) = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.KUBN , 0) = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.KUBN , 0 ) BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.KUBN , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         '訂正区分
                     Case 19
@@ -409,18 +409,18 @@ Partial Public Class mFrmモニター明細
                         '伝票№
                     Case 20
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.DENP , 0) = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.DENP , 0) = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.DENP , 0 ) BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.DENP , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         '行 
                     Case 21
                         '外部記号 
                     Case 22
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.ITAK , 0) = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.ITAK , 0) = " & gPara基本(i).lngFrom
                         Else
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.ITAK , 0 ) BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.ITAK , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                         End If
                         '大項目金額＆消費税
                     Case 23
@@ -443,13 +443,13 @@ Partial Public Class mFrmモニター明細
                             mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.KISETU ,0) " & mstrWhereInKisetu
                         Else
                             If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                                mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.KISETU , 0) = " & CStr(gPara基本(i).lngFrom)
+                                mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.KISETU , 0) = " & gPara基本(i).lngFrom
                             Else
                                 ' The all-seasons cutoff is 9999 here, not the 99999 used for
                                 ' stores.
                                 If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 9999 Then
                                 Else
-                                    mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.KISETU , 0 ) BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                                    mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.KISETU , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                                 End If
                             End If
                         End If
@@ -471,25 +471,25 @@ Partial Public Class mFrmモニター明細
                         '色番
                     Case 32
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.COLONO , 0) = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.COLONO , 0) = " & gPara基本(i).lngFrom
                         Else
                             ' From 0 with To at 9999 or more means every colour number, so no
                             ' condition is added.
                             If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 9999 Then
                             Else
-                                mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.COLONO , 0 ) BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                                mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.COLONO , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                             End If
                         End If
                         'サイズ№
                     Case 33
                         If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.SIZENO , 0) = " & CStr(gPara基本(i).lngFrom)
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.SIZENO , 0) = " & gPara基本(i).lngFrom
                         Else
                             ' From 0 with To at 9999 or more means every size number, so no
                             ' condition is added.
                             If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 9999 Then
                             Else
-                                mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.SIZENO , 0 ) BETWEEN " & CStr(gPara基本(i).lngFrom) & " AND " & CStr(gPara基本(i).lngTo)
+                                mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.SIZENO , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                             End If
                         End If
                         '色

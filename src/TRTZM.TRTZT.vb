@@ -161,7 +161,7 @@ Partial Public Class mFrmモニター明細
         If mblnKAISYA_FT = False Then
             ' A null company is read as 0 here. The single company comes from gintIni会社, and the
             ' range from mintKAISYA_F to mintKAISYA_T includes both ends.
-            mstrSQLT_Where = " WHERE  NVL(A.KAISYA, 0 ) = " & CStr(gintIni会社)
+            mstrSQLT_Where = " WHERE  NVL(A.KAISYA, 0 ) = " & gintIni会社
         Else
             ''Ｖｆ　WhereのTRTZTに　 A.DELDATE=0 が必ず付いているが今はそのままにしてある
             mstrSQLT_Where = " WHERE  NVL(A.KAISYA, 0 ) BETWEEN " & mintKAISYA_F & " AND " & mintKAISYA_T
@@ -288,7 +288,7 @@ Partial Public Class mFrmモニター明細
                                 Exit Select
                             Else
                                 If .lngFrom = .lngTo Then
-                                    mstrSQLT_Where = mstrSQLT_Where & "  AND  A.S_DATE = " & CStr(.lngFrom)
+                                    mstrSQLT_Where = mstrSQLT_Where & "  AND  A.S_DATE = " & .lngFrom
                                 Else
                                     ' A range is added unless it covers everything: From 0 with To
                                     ' 99999999 adds nothing, while From 0 To 5 gives BETWEEN 0 AND
@@ -323,7 +323,7 @@ Partial Public Class mFrmモニター明細
                                 mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO  " & mstrWhereInTenpo
                             Else
                                 If .lngFrom = .lngTo Then
-                                    mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO = " & CStr(.lngFrom)
+                                    mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO = " & .lngFrom
                                 Else
                                     If .lngFrom <> 0 Or .lngTo < 99999 Then
                                         mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO  BETWEEN " & .lngFrom & " AND " & .lngTo
@@ -340,7 +340,7 @@ Partial Public Class mFrmモニター明細
                         Case 11     ' 担当者コード       ※ＶＦは、従業員コードだった
                             '文字列型の項目の時は、文字(全てが数字の場合も数字)
                             If .lngFrom = .lngTo Then
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TANTO = " & CStr(.lngFrom)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TANTO = " & .lngFrom
                             Else
                                 If .lngFrom <> 0 Or .lngTo < 9999999999999 Then
                                     mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TANTO BETWEEN " & .lngFrom & " AND " & .lngTo
@@ -348,7 +348,7 @@ Partial Public Class mFrmモニター明細
                             End If
                         Case 12     ' 顧客コード        ※ＶＦは、得意先コードだった
                             If .lngFrom = .lngTo Then
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYAKU = " & CStr(.lngFrom)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYAKU = " & .lngFrom
                             Else
                                 If .lngFrom <> 0 Or .lngTo < 9999999999999 Then
                                     mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYAKU BETWEEN " & .lngFrom & " AND " & .lngTo
@@ -356,7 +356,7 @@ Partial Public Class mFrmモニター明細
                             End If
                         Case 13     ' 客層コード
                             If .lngFrom = .lngTo Then       '指定が": Vf がＴｏの数値が１桁多い
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYKSO = " & CStr(.lngFrom)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYKSO = " & .lngFrom
                             Else
                                 If .lngFrom <> 0 Or .lngTo < 999 Then
                                     mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYKSO BETWEEN " & .lngFrom & " AND " & .lngTo
@@ -368,7 +368,7 @@ Partial Public Class mFrmモニター明細
                                 ' NVL turns a null REGNO into 0, so a range that includes 0 also
                                 ' matches rows with no register. Columns compared without NVL,
                                 ' such as TENPO, TANTO and KYAKU, never match a null.
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.REGNO, 0) = " & CStr(.lngFrom)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.REGNO, 0) = " & .lngFrom
                             Else
                                 If .lngFrom <> 0 Or .lngTo < 9999 Then
                                     mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.REGNO, 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
@@ -377,7 +377,7 @@ Partial Public Class mFrmモニター明細
                         Case 16     ' レジ担当者
                         Case 17     ' トラン通番
                             If .lngFrom = .lngTo Then       '指定が ": Vfよりは１桁多い
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.TNMTNO , 0) = " & CStr(.lngFrom)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.TNMTNO , 0) = " & .lngFrom
                             Else
                                 If .lngFrom <> 0 Or .lngTo < 9999999999999 Then
                                     mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.TNMTNO , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
@@ -389,7 +389,7 @@ Partial Public Class mFrmモニター明細
                             If gintKUBN_Type = 0 Then       '伝票区分の範囲選択
                                 '範囲選択
                                 If .lngFrom = .lngTo Then       '指定が ": Vfよりは1桁多い"
-                                    mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.KUBN , 0) = " & CStr(.lngFrom)
+                                    mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.KUBN , 0) = " & .lngFrom
                                 Else
                                     If .lngFrom <> 0 Or .lngTo < 99 Then
                                         mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.KUBN , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
@@ -412,7 +412,7 @@ Partial Public Class mFrmモニター明細
                         Case 19     ' 伝票枚数
                         Case 20     ' レジ金額
                             If .lngFrom = .lngTo Then           '指定が ": Vfよりは１桁多い
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENP , 0) = " & CStr(.lngFrom)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENP , 0) = " & .lngFrom
                             Else
                                 If .lngFrom <> 0 Or .lngTo < 99999999 Then
                                     mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENP , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
@@ -425,7 +425,7 @@ Partial Public Class mFrmモニター明細
                         Case 25     ' 返品期間
                             If .lngFrom = .lngTo Then           '指定が ": Vfよりは１桁多い
                                 ''Ｖｆは期間指定では使用されていない
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DDATE , 0) = " & CStr(.lngFrom)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DDATE , 0) = " & .lngFrom
                             Else
                                 If .lngFrom <> 0 Or .lngTo < 99999999 Then
                                     mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DDATE , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
@@ -435,7 +435,7 @@ Partial Public Class mFrmモニター明細
                         Case 27     ' 登録区分
                         Case 28     ' ＰＯＳ区分
                             If .lngFrom = .lngTo Then           '指定が ": Vfよりは１桁多い
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DKUBN , 0) = " & CStr(.lngFrom)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DKUBN , 0) = " & .lngFrom
                             Else
                                 If .lngFrom <> 0 Or .lngTo < 999 Then
                                     mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DKUBN, 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
@@ -445,7 +445,7 @@ Partial Public Class mFrmモニター明細
                             '文字列型の項目の時は、文字(全てが数字の場合も数字)
                             'Ｖｆはないが従業員コードと同じように文字にしたほうが良い
                             If .lngFrom = .lngTo Then           '指定が ": Vfよりは１桁多い
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DATA13 , 0) = " & CStr(.lngFrom)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DATA13 , 0) = " & .lngFrom
                             Else
                                 If .lngFrom <> 0 Or .lngTo < 9 Then
                                     mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DATA13 , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo

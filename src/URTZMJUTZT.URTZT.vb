@@ -294,7 +294,7 @@ Partial Public Class mFrmモニター明細
         For intIndex = 1 To 60
 
             If gPara取得T(intIndex).blnGetFlag = True Then
-                Select Case CInt(intIndex)
+                Select Case intIndex
 
                     Case 7
                         mstrSQLT_Item += " ,NVL(A.CCD     ,0  )  AS  CCD     "
@@ -685,7 +685,7 @@ Partial Public Class mFrmモニター明細
 
         For intIndex = 1 To mintOrder_Max
 
-            Select Case CInt(mintOrder(intIndex))
+            Select Case mintOrder(intIndex)
 
                 '***  基本項目
                 Case 1
