@@ -13,10 +13,10 @@ Partial Public Class mFrmモニター明細
 	''' </summary>
 	Private Sub subIDOTZ_Order()
 		
-		Dim wCT As Integer
+		Dim intCnt As Integer
 		
-		For wCT = 1 To mintOrder_Max
-			Select Case mintOrder(wCT)
+		For intCnt = 1 To mintOrder_Max
+			Select Case mintOrder(intCnt)
 				Case 1
 					' Every key ends with a comma. The fixed tail added after the loop takes the
 					' place of the next key.
@@ -138,11 +138,11 @@ Partial Public Class mFrmモニター明細
 	''' </summary>
 	Private Sub subJYTZM_Item()
 		
-		Dim wCT As Integer
+		Dim intCnt As Integer
 		
-		For wCT = 1 To 100
-			If gPara取得M(wCT).blnGetFlag = True Then
-				Select Case wCT
+		For intCnt = 1 To 100
+			If gPara取得M(intCnt).blnGetFlag = True Then
+				Select Case intCnt
 					Case 02
 						' A null becomes 0, or ' ' for text columns such as HINBAN, COLOR, SSIZE,
 						' PGMID and the comments. The alias keeps the plain column name, so the

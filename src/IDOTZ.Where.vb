@@ -8,16 +8,16 @@ Partial Public Class mFrmモニター明細
 #Region "  検索処理(Where句作成)  "
     Private Sub subIDOTZ_Where()
 
-        Dim lngCnt As Integer
+        Dim intCnt As Integer
 
         '条件文の作成
         '-データ無し項目のWhereを作成-
-        For lngCnt = 1 To 50
-            With gPara基本(lngCnt)
+        For intCnt = 1 To 50
+            With gPara基本(intCnt)
                 If .blnWhereFlag = True Then
 
                     'Where項目ごとに処理を行う
-                    Select Case lngCnt
+                    Select Case intCnt
 
                         Case 1 '4:日付
                             If .lngFrom = .lngTo Then

@@ -8,11 +8,11 @@ Partial Public Class mFrmモニター明細
 #Region "SQL文作成(店舗売上) W"
     Private Sub subJYTZMJUTZT_Where()
 
-        Dim lngCNT As Integer
-        For lngCNT = 1 To UBound(gPara基本)
-            With gPara基本(lngCNT)
+        Dim intCnt As Integer
+        For intCnt = 1 To UBound(gPara基本)
+            With gPara基本(intCnt)
                 If .blnWhereFlag = True Then
-                    Select Case lngCNT
+                    Select Case intCnt
                         Case 1      '伝票日付　From
                             If .lngFrom = .lngTo Then
                                 ' Example: From 100, To 200 gives "  AND  J.S_DATE BETWEEN 100 AND
@@ -347,7 +347,7 @@ Partial Public Class mFrmモニター明細
                     End Select
                 End If
             End With
-        Next lngCNT
+        Next intCnt
 
     End Sub
 
@@ -356,11 +356,11 @@ Partial Public Class mFrmモニター明細
 #Region "SQL文作成(店舗売上) O"
     Private Sub subJYTZMJUTZT_Order()
 
-        Dim lngCNT As Integer
+        Dim intCnt As Integer
         ' Each sort column is added with a trailing comma, so the fixed key at the end always
         ' completes a valid ORDER BY list. Index 0 of mintOrder is unused.
-        For lngCNT = 1 To mintOrder_Max
-            Select Case mintOrder(lngCNT)
+        For intCnt = 1 To mintOrder_Max
+            Select Case mintOrder(intCnt)
                 Case 1          '伝票日付
                     mstrSQLM_Order = mstrSQLM_Order & " J.S_DATE , "
 

@@ -22,10 +22,10 @@ Partial Public Class mFrmモニター明細
     ''' </summary>
     Private Sub subTable_Chk_Clear()
 
-        Dim A As Integer
+        Dim i As Integer
 
-        For A = 1 To C_商品
-            mblnTable(A) = False
+        For i = 1 To C_商品
+            mblnTable(i) = False
         Next
 
     End Sub
@@ -34,17 +34,17 @@ Partial Public Class mFrmモニター明細
     ''' </summary>
     Private Sub subORDER_Get()
 
-        Dim A As Integer
+        Dim i As Integer
 
         ' Element 0 of gPara基本 is never read. Example: if item 2 has intOrderBy 1 and item 5 has
         ' 2, then mintOrder(1)=2, mintOrder(2)=5 and the max is 2. When two items share an order
         ' number, the later item overwrites the earlier one. mintOrder must be large enough for
         ' the highest intOrderBy.
-        For A = 1 To UBound(gPara基本)
-            If gPara基本(A).intOrderBy <> 0 Then
-                mintOrder(gPara基本(A).intOrderBy) = A
-                If gPara基本(A).intOrderBy > mintOrder_Max Then
-                    mintOrder_Max = gPara基本(A).intOrderBy
+        For i = 1 To UBound(gPara基本)
+            If gPara基本(i).intOrderBy <> 0 Then
+                mintOrder(gPara基本(i).intOrderBy) = i
+                If gPara基本(i).intOrderBy > mintOrder_Max Then
+                    mintOrder_Max = gPara基本(i).intOrderBy
                 End If
             End If
         Next
@@ -224,15 +224,15 @@ Partial Public Class mFrmモニター明細
     ''' </summary>
     Private Sub subSITZM_Item()
 
-        Dim A As Integer
+        Dim i As Integer
 
         '抽出項目をセット
-        For A = 1 To UBound(gPara取得M)
+        For i = 1 To UBound(gPara取得M)
 
             ' Element 0 of gPara取得M is never read.
-            If gPara取得M(A).blnGetFlag = True Then
+            If gPara取得M(i).blnGetFlag = True Then
 
-                Select Case A
+                Select Case i
                     Case 1 ' ＨＤ区分
                     Case 2 ' 作成日
                         mstrSQLM_Item = mstrSQLM_Item & " ,NVL(A.S_DATE    ,0 )  AS  S_DATE "

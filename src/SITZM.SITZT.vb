@@ -7,14 +7,14 @@ Partial Public Class mFrmモニター明細
     ''' already in place.
     ''' </summary>
     Private Sub subSITZM_Where()
-        Dim lngcnt As Integer
+        Dim intCnt As Integer
         ' Index 0 is never read. The loop index is the item number that the Select Case below
         ' dispatches on, so entries must stay in this fixed order.
-        For lngcnt = 1 To UBound(gPara基本)
-            With gPara基本(lngcnt)
+        For intCnt = 1 To UBound(gPara基本)
+            With gPara基本(intCnt)
                 ' Entries whose flag is off add nothing, whatever their From/To values hold.
                 If .blnWhereFlag Then
-                    Select Case lngcnt
+                    Select Case intCnt
                         Case 1 '年月(S_DATE)
                             ' The equality test comes before the full-range test, so a 0..0 range
                             ' yields "= 0" rather than no condition.
@@ -309,11 +309,11 @@ Partial Public Class mFrmモニター明細
     ''' supplies the ORDER BY keyword.
     ''' </summary>
     Private Sub subSITZM_Order()
-        Dim lngcnt As Integer
+        Dim intCnt As Integer
 
         ' mintOrder(1) is the highest-priority key. Index 0 is not read.
-        For lngcnt = 1 To mintOrder_Max
-            Select Case mintOrder(lngcnt)
+        For intCnt = 1 To mintOrder_Max
+            Select Case mintOrder(intCnt)
                 Case 1 '年月(S_DATE)
                     mstrSQLM_Order = mstrSQLM_Order & " A.S_DATE , "
                 Case 2 '会社

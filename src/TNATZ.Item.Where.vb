@@ -220,8 +220,8 @@ Partial Public Class mFrmモニター明細
         ' Each condition is ANDed on; when From equals To, "=" is used, which matches the same
         ' rows as BETWEEN.
         Dim i As Integer
-        Dim lngFromDaniji As Long
-        Dim lngToDaniji As Long
+        Dim lngFromDateTime As Long
+        Dim lngToDateTime As Long
 
         ' The upper bound is fixed rather than taken from UBound, and numbers 34 and 37 to 40 add
         ' no condition.
@@ -249,11 +249,11 @@ Partial Public Class mFrmモニター明細
                         ' example, date 5 with From time 93000 gives 5093000. STIME must stay
                         ' below 1000000 or it carries into the date part. Long is 64-bit, so an
                         ' eight-digit date times 1000000 still fits.
-                        lngFromDaniji = gPara基本(1).lngFrom * 1000000 + gPara基本(i).lngFrom
-                        lngToDaniji = gPara基本(1).lngTo * 1000000 + gPara基本(i).lngTo
+                        lngFromDateTime = gPara基本(1).lngFrom * 1000000 + gPara基本(i).lngFrom
+                        lngToDateTime = gPara基本(1).lngTo * 1000000 + gPara基本(i).lngTo
                         ' The same calculation is done on the columns so both sides have the same
                         ' scale.
-                        mstrSQLM_Where = mstrSQLM_Where & "  AND  (A.SDATE * 1000000) + A.STIME  BETWEEN " & lngFromDaniji & " AND " & lngToDaniji
+                        mstrSQLM_Where = mstrSQLM_Where & "  AND  (A.SDATE * 1000000) + A.STIME  BETWEEN " & lngFromDateTime & " AND " & lngToDateTime
                         '店
                     Case 3
                         If gblnInBRILALIO = False Then

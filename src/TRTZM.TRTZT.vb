@@ -268,8 +268,8 @@ Partial Public Class mFrmモニター明細
     Private Sub subTRTZT_Where()
         ' Long is needed because an eight-digit date times 1000000 is near 1E14, far past the
         ' Integer limit.
-        Dim lngF As Long        '比較用
-        Dim lngT As Long        'Ｔｏ比較用
+        Dim lngFromDateTime As Long        '比較用
+        Dim lngToDateTime As Long        'Ｔｏ比較用
 
         ' gPara基本 must reach index 30; index 0 is never read.
         For I = 1 To 30 '最後のフィールドのDel（65)は、SQL(UTIME)でＶＦと合わせるため
@@ -310,12 +310,12 @@ Partial Public Class mFrmモニター明細
                                 ''＜注意＞
                                 ''時間が前日ならば前日の伝票というデータの作りだった。
                                 ''現在はまだシステムで対応していない。　○○
-                                lngF = gPara基本(1).lngFrom * 1000000 + .lngFrom
+                                lngFromDateTime = gPara基本(1).lngFrom * 1000000 + .lngFrom
                                 ' The date fills the digits above the time, so the time must stay
                                 ' below 1000000 for the combined value to order by date first; a
                                 ' date of 12345678 with a time of 93000 gives 12345678093000.
-                                lngT = gPara基本(1).lngTo * 1000000 + .lngTo
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  (A.S_DATE * 1000000) + A.UTIME  " & "BETWEEN " & lngF & " AND " & lngT
+                                lngToDateTime = gPara基本(1).lngTo * 1000000 + .lngTo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  (A.S_DATE * 1000000) + A.UTIME  " & "BETWEEN " & lngFromDateTime & " AND " & lngToDateTime
                             End If
                         Case 3      ' 店舗
                             If mblnTenpoFree = True Then

@@ -13,8 +13,8 @@ Partial Public Class mFrmモニター明細
     Private Sub subTRTZM_Where()
 
         Dim i As Integer
-        Dim w_lngFrom As Long
-        Dim w_lngTo As Long
+        Dim lngFromDateTime As Long
+        Dim lngToDateTime As Long
 
 
         For i = 1 To 40
@@ -49,11 +49,11 @@ Partial Public Class mFrmモニター明細
                         ' Case 1 off, this index adds no condition.
                         Case 2  ' 売上期間 + 時刻
                             If (gPara基本(1).blnWhereFlag = True) Then
-                                w_lngFrom = (gPara基本(1).lngFrom * 1000000) + .lngFrom
-                                w_lngTo = (gPara基本(1).lngTo * 1000000) + .lngTo
+                                lngFromDateTime = (gPara基本(1).lngFrom * 1000000) + .lngFrom
+                                lngToDateTime = (gPara基本(1).lngTo * 1000000) + .lngTo
 
                                 mstrSQLM_Where = mstrSQLM_Where & "  AND  " & _
-                                        "(A.S_DATE * 1000000) + A.UTIME  BETWEEN " & w_lngFrom & " AND " & w_lngTo
+                                        "(A.S_DATE * 1000000) + A.UTIME  BETWEEN " & lngFromDateTime & " AND " & lngToDateTime
                             End If
 
                         Case 3   ' 店舗

@@ -15,8 +15,8 @@ Partial Public Class mFrmモニター明細
 	'************************************************************************************************
 	Private Sub subURTZM_Where()
 
-        Dim lngFromDate As Long
-		Dim lngToDate As Long
+        Dim lngFromDateTime As Long
+		Dim lngToDateTime As Long
 		Dim intJJ As Integer        'ＳＱＬ変換用ローカルカウンタ
 
         ' The loop starts at 1, so element 0 of gPara基本 is never read. Each index matches one Case
@@ -59,14 +59,14 @@ Partial Public Class mFrmモニター明細
                         ' A time range only takes effect together with the date range of item 1.
                         ' If item 1 is not flagged, the time range of item 2 adds no condition.
                         If gPara基本(1).blnWhereFlag = True Then
-                            lngFromDate = (gPara基本(1).lngFrom * 1000000) + .lngFrom         'KeyはDate,UTIME (yymmdd00-99)
-                            lngToDate = (gPara基本(1).lngTo * 1000000) + .lngTo               'KeyはDate,UTIME (yymmdd00-99)
+                            lngFromDateTime = (gPara基本(1).lngFrom * 1000000) + .lngFrom         'KeyはDate,UTIME (yymmdd00-99)
+                            lngToDateTime = (gPara基本(1).lngTo * 1000000) + .lngTo               'KeyはDate,UTIME (yymmdd00-99)
                             ' Case 2 combines date and time into one number of the form date *
                             ' 1000000 + UTIME. For example, a date of 12345678 and a UTIME of
                             ' 93000 give 12345678093000. The value needs 14 digits, so it fits in
                             ' a 64-bit Long. The SQL side applies the same formula to A.S_DATE and
                             ' A.UTIME, so the two bounds compare on the same scale.
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  " & "(A.S_DATE * 1000000) + A.UTIME  BETWEEN " & lngFromDate & " AND " & lngToDate
+                            mstrSQLM_Where = mstrSQLM_Where & "  AND  " & "(A.S_DATE * 1000000) + A.UTIME  BETWEEN " & lngFromDateTime & " AND " & lngToDateTime
                         Else
                         End If
 

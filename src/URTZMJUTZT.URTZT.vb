@@ -393,8 +393,8 @@ Partial Public Class mFrmモニター明細
 
         Dim intIndex As Integer     '*** ループカウンタ
 
-        Dim lngZF   As Long     '***
-        Dim lngZT   As Long     '***
+        Dim lngFromDateTime   As Long     '***
+        Dim lngToDateTime   As Long     '***
 
         For intIndex = 1 To 50
             With gPara基本(intIndex)
@@ -430,10 +430,10 @@ Partial Public Class mFrmモニター明細
                             '***   基本項目(時間) (MIN,MAX判定)
                             If gPara基本(1).blnWhereFlag = True Then
 
-                                lngZF = (gPara基本(1).lngFrom * 1000000) + .lngFrom
-                                lngZT = (gPara基本(1).lngTo * 1000000) + .lngTo
+                                lngFromDateTime = (gPara基本(1).lngFrom * 1000000) + .lngFrom
+                                lngToDateTime = (gPara基本(1).lngTo * 1000000) + .lngTo
                                 '***  日付＋時間
-                                mstrSQLT_Where += "  AND  (A.S_DATE * 1000000) + A.UTIME  BETWEEN " & lngZF & " AND " & lngZT
+                                mstrSQLT_Where += "  AND  (A.S_DATE * 1000000) + A.UTIME  BETWEEN " & lngFromDateTime & " AND " & lngToDateTime
 
                             End If
 

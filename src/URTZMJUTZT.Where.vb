@@ -18,8 +18,8 @@ Partial Public Class mFrmモニター明細
 	''' </summary>
 	Private Sub subURTZMJUTZT_Where()
 		Dim i As Integer
-		Dim lngFromUtime As Long
-		Dim lngToUtime As Long
+		Dim lngFromDateTime As Long
+		Dim lngToDateTime As Long
 		
 		' Only indices 1 to 44 have clauses. Any higher index adds nothing.
 		For i = 1 To UBound(gPara基本)
@@ -57,10 +57,10 @@ Partial Public Class mFrmモニター明細
 								' range can cross midnight. For example, date 12345678 with time
 								' 93000 gives 12345678093000. This needs a Long, and the time must
 								' stay under 1000000.
-								lngFromUtime = gPara基本(1).lngFrom * 1000000 + .lngFrom
-								lngToUtime = gPara基本(1).lngTo * 1000000 + .lngTo
+								lngFromDateTime = gPara基本(1).lngFrom * 1000000 + .lngFrom
+								lngToDateTime = gPara基本(1).lngTo * 1000000 + .lngTo
 								mstrSQLM_Where = mstrSQLM_Where & _
-												 "  AND  (J.S_DATE * 1000000) + NVL(A.UTIME, 0)  BETWEEN " & lngFromUtime & " AND " & lngToUtime
+												 "  AND  (J.S_DATE * 1000000) + NVL(A.UTIME, 0)  BETWEEN " & lngFromDateTime & " AND " & lngToDateTime
 							End If
 							
 						Case 3 '店
