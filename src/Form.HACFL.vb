@@ -70,7 +70,7 @@ Partial Public Class mFrmモニター明細
 
     End Sub
 
-    Private Sub mFrm集計_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub mFrmモニター明細_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Text = "抽出処理 Ver(" & ProductVersion & ")"
         gstrAPL_PATH = Application.StartupPath
         gobjCommDB.mstrPATH = gstrAPL_PATH
@@ -132,7 +132,7 @@ Partial Public Class mFrmモニター明細
 
     End Sub
 
-    Private Sub mFrm集計_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub mFrmモニター明細_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Dim dtvData As DataView
         Dim drvWk As DataRowView
 
@@ -186,7 +186,7 @@ Partial Public Class mFrmモニター明細
 
     End Sub
 
-    Private Sub mFrm集計_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub mFrmモニター明細_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' After a failed start the common end routine is skipped and the caller sees the run as
         ' cancelled.
         If mbln強制終了 = True Then
