@@ -436,9 +436,9 @@ Partial Public Class mFrmモニター明細
         ' The WHERE clause is always started here, so the filter step can append AND conditions
         ' safely.
         If mblnKAISYA_FT = False Then
-            mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) = " & gintIni会社 & ""
+            mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) = " & gintIni会社
         Else
-            mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) BETWEEN " & mintKAISYA_F & " AND " & mintKAISYA_T & ""
+            mstrSQLM_Where = " WHERE  NVL(A.KAISYA, 0 ) BETWEEN " & mintKAISYA_F & " AND " & mintKAISYA_T
         End If
 
         ' DELDATE is compared directly without NVL, so rows where it is null are never listed.

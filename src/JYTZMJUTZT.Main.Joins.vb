@@ -473,7 +473,6 @@ Partial Public Class mFrmモニター明細
 
 
     Private Sub subMain_Syori()
-        Dim lngRTN As Integer
 
         '処理順位を取得
         pbrsyori.Maximum = 6
@@ -536,7 +535,7 @@ Partial Public Class mFrmモニター明細
                 Case Else
             End Select
             'パラメータを作成
-            lngRTN = FncDATA_GetM()
+            Call FncDATA_GetM()
         End If
 
         pbrsyori.Value = 4
@@ -552,20 +551,20 @@ Partial Public Class mFrmモニター明細
                     'SQL文の作成
                     Call subMake_SQL_SITZT()
                     'パラメータを作成
-                    lngRTN = FncDATA_GetT()
+                    Call FncDATA_GetT()
 
 
                 Case 34   '売上
                     'SQL文の作成
                     Call subMake_SQL_URTZT()
                     'パラメータを作成
-                    lngRTN = FncDATA_GetT()
+                    Call FncDATA_GetT()
 
                 Case 71       '在庫調整
                     'SQL文の作成
                     Call subMake_SQL_TRTZT()
                     'パラメータを作成
-                    lngRTN = FncDATA_GetT()
+                    Call FncDATA_GetT()
 
                 Case Else
             End Select
